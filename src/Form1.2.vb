@@ -714,7 +714,7 @@ Partial Public Class Form1
             End If
             Grid.Initialize_2(pic_data, upside)
             PictureBox1.Invalidate()
-            Line_data = kifu_data(b, c)   '棋譜データに戻す
+            Line_data = rec(b, c)   '棋譜データに戻す
             If Mid(Line_data, 1, 2) = "f5" Then
                 kifu_s = True
             Else

@@ -251,8 +251,16 @@ Partial Public Class Form1
                 ChangeTurn()
             End If
 
+            c_str = Line_data
+            ' Line_data keeps the full record so stepping can continue. Only the first Number
+            ' moves (2 × Number characters) are shown in txt_kifu2.
+            c_str = Mid(c_str, 1, Number * 2)
+            txt_kifu2.Text = c_str
+            txt_kifu2.Update()
+
             ' The side shown assumes strict alternation: after an even number of moves Black is
-            ' marked. Passes are not taken into account.
+            ' marked. Passes are not taken into account. It is set after txt_kifu2, whose
+            ' TextChanged marks Black.
             If Number / 2 = Int(Number / 2) Then
                 rd_black.Checked = True
                 rd_black.Update()
@@ -260,13 +268,6 @@ Partial Public Class Form1
                 rd_white.Checked = True
                 rd_white.Update()
             End If
-
-            c_str = Line_data
-            ' Line_data keeps the full record so stepping can continue. Only the first Number
-            ' moves (2 × Number characters) are shown in txt_kifu2.
-            c_str = Mid(c_str, 1, Number * 2)
-            txt_kifu2.Text = c_str
-            txt_kifu2.Update()
 
             Call pic_start()
         End If
@@ -324,13 +325,6 @@ Partial Public Class Form1
             Grid.Initialize()
             PictureBox1.Invalidate()
             Turn = CellStatus.Black
-            If Number / 2 = Int(Number / 2) Then
-                rd_black.Checked = True
-                rd_black.Update()
-            Else
-                rd_white.Checked = True
-                rd_c_white.Update()
-            End If
 
             For q = 1 To Number
                 thisCell_s = Grid.Cells(Cell_x(q), cell_y(q))
@@ -344,6 +338,13 @@ Partial Public Class Form1
             c_str = Mid(c_str, 1, Number * 2)
             txt_kifu2.Text = c_str
             txt_kifu2.Update()
+            If Number / 2 = Int(Number / 2) Then
+                rd_black.Checked = True
+                rd_black.Update()
+            Else
+                rd_white.Checked = True
+                rd_c_white.Update()
+            End If
             Call pic_start()
         End If
 

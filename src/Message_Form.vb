@@ -10,6 +10,7 @@ Public Class Message_Form
             str = Mid(str_mes, i * 2 - 1, 2)
             ListBox1.Items.Add(str)
         Next i
+        MyBase.ShowDialog(Owner)
     End Sub
 
 End Class
