@@ -643,6 +643,7 @@ Partial Public Class Form1
         Dim c As Integer
         Dim o_data_hairetu As Integer
         Dim rnd_num As Integer
+        Dim o_rows(colum_data) As Integer
         Call initialize()
         rd_output_mode.Checked = True
         rd_input_mode.Checked = False
@@ -671,6 +672,7 @@ Partial Public Class Form1
             Else
                 o_data_hairetu = o_data_hairetu + 1  '予備棋譜数を記録
                 o_data(o_data_hairetu) = kifu_data(selected_group_item, k)
+                o_rows(o_data_hairetu) = k
             End If
 
         Next
@@ -679,9 +681,9 @@ Partial Public Class Form1
 
         Randomize()
         ' Rnd is in [0, 1), so rnd_num runs from 1 to o_data_hairetu; with 5 candidates, Rnd 0.99
-        ' gives Int(5.95) = 5. With no candidates the result is 1.
+        ' gives Int(5.95) = 5. With no candidates the result is 1, and row 0 is empty.
         rnd_num = Int(o_data_hairetu * Rnd() + 1)
-        c = rnd_num
+        c = o_rows(rnd_num)
         select_index = c
         CType(sender, Button).Text = memo(b, c) & "(" & kifu_count(b, c) & ")"
 
