@@ -214,6 +214,7 @@ Partial Public Class Form1
 
         Call analyze()
         Turn = CellStatus.Black
+        Number = 0
 
     End Sub
 

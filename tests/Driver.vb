@@ -56,10 +56,11 @@ Module Driver
     End Sub
 
     ''' <summary>
-    ''' Opens Form1 from the shipped data file, or from the named file kept beside the tests.
+    ''' Opens Form1 from the shipped data file, from the named file kept beside the tests, or,
+    ''' given Nothing, from the data file as the last run left it.
     ''' </summary>
     Public Function Open(Optional ByVal data As String = "shipped_data.csv") As Form1
-        File.Copy(Path.Combine(Dir, data), DataFile, True)
+        If data IsNot Nothing Then File.Copy(Path.Combine(Dir, data), DataFile, True)
         Messages.Clear()
         Dialogs.Clear()
         Boards.Clear()
@@ -115,7 +116,6 @@ Module Driver
         Else
             Raise(c, "OnClick")
         End If
-        Application.DoEvents()
     End Sub
 
     ''' <summary>
@@ -125,7 +125,6 @@ Module Driver
     Public Sub ClickSquare(ByVal f As Form1, ByVal col As Integer, ByVal row As Integer)
         Cursor.Position = f.PictureBox1.PointToScreen(New Point(15 + 48 * col + 24, 15 + 48 * row + 24))
         Raise(f.PictureBox1, "OnClick")
-        Application.DoEvents()
     End Sub
 
     ''' <summary>
@@ -135,8 +134,29 @@ Module Driver
         ClickSquare(f, Asc(move(0)) - Asc("a"c), Asc(move(1)) - Asc("1"c))
     End Sub
 
-    Private Sub Raise(ByVal c As Control, ByVal method As String)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    Public Sub Raise(ByVal c As Control, ByVal method As String, Optional ByVal e As EventArgs = Nothing)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The data file's line of a record, such as "a1", split into its fields.
+    ''' </summary>
+    Public Function Record(ByVal name As String) As String()
+        Return File.ReadAllLines(DataFile).Select(Function(l) l.Split(","c)).First(Function(r) r.Length > 8 AndAlso r(1) = name)
+    End Function
+
+    ''' <summary>
+    ''' Writes wz.txt beside the exe with a record, a side to move and a board of 64 squares
+    ''' ("*", "O", "-"), and presses "wz.text".
+    ''' </summary>
+    Public Sub LoadWz(ByVal f As Form1, ByVal moves As String, ByVal blackToMove As Boolean, ByVal squares As String)
+        Dim lines As New List(Of String) From {"", "", "", "", "", moves, "", If(blackToMove, "     ##", "     ()"), "", ""}
+        For r = 0 To 7
+            lines.Add("   " & String.Join(" ", squares.Substring(r * 8, 8).Select(Function(c) If(c = "*"c, "##", If(c = "O"c, "()", "--")))))
+        Next r
+        File.WriteAllLines(Path.Combine(Dir, "wz.txt"), lines)
+        f.file_exe.PerformClick()
     End Sub
 
     ''' <summary>
