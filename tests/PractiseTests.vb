@@ -1,0 +1,251 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' Jobs 9 to 11, 13 to 17 and 19: practising problems, and the rules they rest on.
+''' </summary>
+Public Class PractiseTests
+
+    ''' <summary>
+    ''' Job 9: a record button shows its position, and a right answer is played and answered.
+    ''' </summary>
+    <Fact>
+    Public Sub PractisesAProblem()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                Press(f, "a1")
+                Assert.Equal(After("f5d6c3d3"), Board(f))
+                ClickMove(f, "c4")
+                Assert.Equal({"終了です", "パーフェクトです！"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
+                Assert.Equal("q1(1)", Find(Of Button)(f, "a1").Text)
+                Assert.Equal({"1", "0"}, Record("a1").Skip(2).Take(2))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A wrong click counts a mistake and the recorded move is played; Color Clear resets it.
+    ''' </summary>
+    <Fact>
+    Public Sub CountsAMistake()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                Press(f, "a1")
+                ClickMove(f, "c3")
+                Assert.Equal({"!", "終了です", "1回間違えました"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4f4"), Boards(1))
+                Assert.Equal(Color.SkyBlue, Find(Of Button)(f, "a1").BackColor)
+                Assert.Equal("1", Record("a1")(3))
+                f.ck_color_clear.Checked = True
+                Press(f, "a1")
+                Assert.Equal("0", Record("a1")(3))
+                Assert.Equal(Color.White, Find(Of Button)(f, "a1").BackColor)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' With Auto Reverse a White player's board is drawn turned, and clicks follow the drawing.
+    ''' </summary>
+    <Fact>
+    Public Sub TurnsAWhitePlayersBoard()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                Press(f, "b1")
+                Dim shot As New Bitmap(f.PictureBox1.Width, f.PictureBox1.Height)
+                f.PictureBox1.DrawToBitmap(shot, New Rectangle(Point.Empty, shot.Size))
+                ' White's d6 is drawn on the square of e3, Black's c3 on that of f6.
+                Assert.Equal(Color.White.ToArgb(), shot.GetPixel(15 + 48 * 4 + 24, 15 + 48 * 2 + 24).ToArgb())
+                Assert.Equal(Color.Black.ToArgb(), shot.GetPixel(15 + 48 * 5 + 24, 15 + 48 * 5 + 24).ToArgb())
+                ClickSquare(f, 7 - 3, 7 - 2)
+                Assert.Equal({"終了です", "パーフェクトです！"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4"), Boards(0))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 10: with Show checked a record button replays its moves by itself.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowsAProblemsMoves()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                f.ck_show.Checked = True
+                f.TrackBar1.Value = 2000
+                Press(f, "a1")
+                Assert.Equal({"終了です"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 11: "Black(n)" and "White(n)" practise a problem for that player.
+    ''' </summary>
+    <Fact>
+    Public Sub PractisesARandomProblemOfAColour()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                f.Black_exe.PerformClick()
+                Assert.Equal(After("f5d6c3d3"), Board(f))
+                ClickMove(f, "c4")
+                f.White_exe.PerformClick()
+                Assert.Equal("q2(1)", f.White_exe.Text)
+                Assert.Equal(After("f5d6c3"), Board(f))
+                ClickSquare(f, 7 - 3, 7 - 2)
+                Assert.Equal({"終了です", "パーフェクトです！", "終了です", "パーフェクトです！"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
+                Assert.Equal(After("f5d6c3d3c4"), Boards(2))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 13: "Abst" replays every checked record, asking after each; No stops it.
+    ''' </summary>
+    <Fact>
+    Public Sub ReplaysTheCheckedRecords()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                f.TrackBar1.Value = 0
+                f.Abst_exe.PerformClick()
+                Assert.Equal({"処理を続けますか？", "処理を続けますか？", "Abstを終了します"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
+                Assert.Equal("Abst(1)", f.Abst_exe.Text)
+                Answers.Enqueue(DialogResult.No)
+                f.Abst_exe.PerformClick()
+                Assert.Equal({"処理を続けますか？", "Abstを終了します"}, Messages.Skip(3))
+                Assert.Equal("Abst(2)", f.Abst_exe.Text)
+                Assert.Contains("Abst,2,", File.ReadAllText(DataFile))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 14: a record's check box toggles its mark, kept in the file for the next start.
+    ''' </summary>
+    <Fact>
+    Public Sub MarksARecord()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                Press(f, "ckbb1")
+                Assert.Equal("*", Record("b1")(7))
+                Press(f, "ckba1")
+                Assert.Equal("", Record("a1")(7))
+                f = Open(Nothing)
+                Assert.True(Find(Of CheckBox)(f, "ckbb1").Checked)
+                Assert.False(Find(Of CheckBox)(f, "ckba1").Checked)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 15: "All Color Clear" sets every mistake count to 0.
+    ''' </summary>
+    <Fact>
+    Public Sub ClearsAllColours()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                f.Color_clear_exe.PerformClick()
+                Assert.All({"d1", "d4", "d8"}, Sub(n) Assert.Equal(Color.White, Find(Of Button)(f, n).BackColor))
+                Assert.DoesNotContain(File.ReadAllLines(DataFile).Skip(49), Function(l) l <> "" AndAlso l.Split(","c)(3) <> "0")
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The colour of a record button by its mistakes.
+    ''' </summary>
+    <Fact>
+    Public Sub ColoursFollowTheMistakes()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                Assert.Equal({Color.White, Color.SkyBlue, Color.SkyBlue, Color.Chartreuse, Color.Chartreuse, Color.Yellow, Color.Yellow, Color.Red, Color.Red},
+                             {"d26", "d1", "d2", "d3", "d4", "d5", "d6", "d7", "d8"}.Select(Function(n) Find(Of Button)(f, n).BackColor))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 16: "初期化" saves and returns to a new board and a cleared form.
+    ''' </summary>
+    <Fact>
+    Public Sub StartsAfresh()
+        Run(Sub()
+                Dim f = Open()
+                f.SelectNew.PerformClick()
+                f.txt_pic.Text = "x"
+                f.txt_memo.Text = "memo"
+                f.exe.PerformClick()
+                Assert.Equal(After(""), Board(f))
+                Assert.Equal("", f.txt_pic.Text & f.txt_memo.Text)
+                Assert.Equal("an_sum", Record("an_sum")(1))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 17: Till and Auto Reverse are saved and restored at the next start.
+    ''' </summary>
+    <Fact>
+    Public Sub KeepsTheSettings()
+        Run(Sub()
+                Dim f = Open()
+                f.Comb_till.Text = "50"
+                f.ck_auto_reverse.Checked = False
+                f.exe.PerformClick()
+                Assert.Contains("Black,0,White,0,Till,50,Abst,0,AutoReverse,0", File.ReadAllLines(DataFile))
+                f = Open(Nothing)
+                Assert.Equal("50", f.Comb_till.Text)
+                Assert.False(f.ck_auto_reverse.Checked)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A game ends on a full board, when neither side can move, when a colour is gone, and at
+    ''' Till.
+    ''' </summary>
+    <Fact>
+    Public Sub EndsTheGame()
+        Run(Sub()
+                Dim f = Open()
+                For Each squares In {"-O*" & New String("O"c, 61), "-O*" & New String("-"c, 60) & "O", "-O*" & New String("-"c, 61)}
+                    LoadWz(f, "f5", True, squares)
+                    f.rd_c_black.Checked = True
+                    f.start_exe.PerformClick()
+                    ClickMove(f, "a1")
+                Next
+                Assert.Equal({" 3対 61で白の勝ち", "パーフェクトです！", " 3対 1で黒の勝ち", "パーフェクトです！", " 3対 0で黒の勝ち", "パーフェクトです！"}, Messages)
+                Messages.Clear()
+                Boards.Clear()
+                Dim game = "f5f4c3d6g4e3d7c7d3e7e2g3e6e1f1h4d1g6f6c4d8b3g5c5f7h6d2c2b5e8f2c6f8g7f3g1b4a4a3a2h3b2g8h8b8c1"
+                f.SelectNew.PerformClick()
+                f.txt_kifu2.Text = game
+                f.file_exe3.PerformClick()
+                For i = 1 To 44
+                    f.forward_exe.PerformClick()
+                Next
+                Assert.Empty(Messages)
+                f.forward_exe.PerformClick()
+                Assert.Equal({"終了です", "パーフェクトです！"}, Messages)
+                Assert.Equal(After(game.Substring(0, 90)), Boards(0))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' group_make splits candidate records by their move at a step, the first of each kept.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupsCandidatesByTheirMove()
+        Run(Sub()
+                Dim f = Open()
+                Dim field = Function(name As String) GetType(Form1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim orders = CType(field("O_Order2").GetValue(f), String(,))
+                Dim items = CType(field("defined_item_no").GetValue(f), Integer())
+                field("Number2").SetValue(f, 3)
+                For Each c In {Tuple.Create(1, 2, "d3"), Tuple.Create(2, 5, "c4"), Tuple.Create(3, 7, "d3")}
+                    items(c.Item1) = c.Item2
+                    orders(3, c.Item2) = c.Item3
+                Next
+                f.group_make(3)
+                Assert.Equal(2, field("group_no").GetValue(f))
+                Assert.Equal({"d3", "c4"}, CType(field("group_data").GetValue(f), String()).Skip(1).Take(2))
+                Dim members = CType(field("group_item_no").GetValue(f), Integer(,))
+                Assert.Equal({2, 7, 5}, {members(1, 1), members(2, 1), members(1, 2)})
+                Assert.Equal({2, 1}, CType(field("group_item_max").GetValue(f), Integer()).Skip(1).Take(2))
+            End Sub)
+    End Sub
+
+End Class
