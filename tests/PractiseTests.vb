@@ -248,4 +248,39 @@ Public Class PractiseTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Job 19: Pictures reads the squares and the side to move from a dropped board image.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadsABoardImage()
+        Run(Sub()
+                Open()
+                Dim position = After("f5d6")
+                Dim image = Path.Combine(Dir, "board.png")
+                Using bmp As New Bitmap(400, 400), g = Graphics.FromImage(bmp)
+                    g.Clear(Color.Green)
+                    For k = 0 To 63
+                        If position(k) <> "-"c Then g.FillEllipse(If(position(k) = "*"c, Brushes.Black, Brushes.White), 50 * (k Mod 8) + 5, 50 * (k \ 8) + 5, 40, 40)
+                    Next
+                    bmp.Save(image)
+                End Using
+                Dim p As New Pictures
+                Dim answers As New List(Of String)
+                AddHandler p.AnswerChanged, Sub(s, e) answers.Add(e.Answer)
+                p.Show()
+                Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {image}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+                Raise(p.PictureBox1, "OnDragEnter", drop)
+                Raise(p.PictureBox1, "OnDragDrop", drop)
+                Raise(p.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Raise(p.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 400, 400, 0))
+                Raise(p.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 400, 400, 0))
+                ' 58 empty squares, an even number: "*".
+                Assert.Equal(position & "*", p.txt_ans.Text)
+                Assert.Equal(position & "*", Clipboard.GetText())
+                Assert.Equal(position & "*", answers.Last())
+                p.Clear_exe.PerformClick()
+                Assert.Equal("", p.txt_ans.Text & p.lbl_file_name.Text)
+            End Sub)
+    End Sub
+
 End Class
