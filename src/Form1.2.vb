@@ -354,9 +354,6 @@ Partial Public Class Form1
         PictureBox1.Enabled = True
         ck_auto_reverse.Update()
         Call button_name()
-        mode_out2()
-        input_mode = 0
-        rd_output_mode.Checked = True
         cross = True
         Dim b As Integer
         Dim al As String
@@ -379,19 +376,12 @@ Partial Public Class Form1
         ' The rest of the name after the prefix is the row, so "ab3" gives al2 "ab" and num 3, and
         ' "a12" gives "a" and 12.
         num = CType(al.Substring(al2.Length(), al.Length() - al2.Length()), Integer)
-        lbl_now_button.Text = al2 & num
         selected_x = b
         selected_y = num
 
-        ' Exactly 60 '-' characters in the stored position selects input_mode 0; any other count
-        ' selects -1.
-        If CountChar(halfway_pic_data(selected_x, selected_y), "-") = 60 Then
-            input_mode = 0
-        Else
-            input_mode = -1
-        End If
-        ' Shift only shows a message. Ctrl writes data only when the insertion slot already holds
-        ' a position. Any other click displays the clicked record.
+        ' Shift only shows a message. Ctrl writes the data on the form, as it stands, only when the
+        ' insertion slot already holds a position. Any other click clears the form and displays the
+        ' clicked record.
         If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
             MsgBox("Shiftキーが押されています。")
         ElseIf (Control.ModifierKeys And Keys.Control) = Keys.Control Then
@@ -404,6 +394,18 @@ Partial Public Class Form1
 
             End If
         Else
+            mode_out2()
+            input_mode = 0
+            rd_output_mode.Checked = True
+            lbl_now_button.Text = al2 & num
+
+            ' Exactly 60 '-' characters in the stored position selects input_mode 0; any other count
+            ' selects -1.
+            If CountChar(halfway_pic_data(selected_x, selected_y), "-") = 60 Then
+                input_mode = 0
+            Else
+                input_mode = -1
+            End If
             Call initialize()
             CType(sender, Button).Text = memo(b, num) & "(" & kifu_count(b, num) & ")"
             pic_data = halfway_pic_data(b, num)

@@ -192,4 +192,21 @@ Module Driver
         Return Pic(g)
     End Function
 
+    ''' <summary>
+    ''' Runs action with the Ctrl key held down, pressed through the X server as a user would.
+    ''' </summary>
+    Public Sub WithCtrl(ByVal action As Action)
+        Key("keydown")
+        action()
+        Key("keyup")
+    End Sub
+
+    Private Sub Key(ByVal how As String)
+        Process.Start("xdotool", how & " Control_L").WaitForExit()
+        For i = 1 To 20
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Next
+    End Sub
+
 End Module

@@ -187,6 +187,24 @@ Public Class MakingTests
     End Sub
 
     ''' <summary>
+    ''' Job 8: Ctrl+click on a record button writes the data on the form as "Send data" does.
+    ''' </summary>
+    <Fact>
+    Public Sub WritesTheDataOnCtrlClick()
+        Run(Sub()
+                Dim f = Open("problems.csv")
+                Press(f, "a1")
+                f.insert_exe.PerformClick()
+                f.back_exe.PerformClick()
+                ClickMove(f, "d3")
+                WithCtrl(Sub() Press(f, "a5"))
+                Assert.Equal({"Ctrlキーが押されています。", "a2に送りました"}, Messages)
+                Assert.StartsWith(After("f5d6c3") & "O*", Record("a2")(5))
+                Assert.Equal({"d3", "*", "f5d6c3d3"}, Record("a2").Skip(6))
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Job 18: each Select menu selects the text of its box.
     ''' </summary>
     <Fact>
