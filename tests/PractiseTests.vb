@@ -63,6 +63,32 @@ Public Class PractiseTests
     End Sub
 
     ''' <summary>
+    ''' Where the player does not move first, the opponent's first recorded move is played.
+    ''' </summary>
+    <Fact>
+    Public Sub PlaysTheOpponentsFirstMove()
+        Run(Sub()
+                Dim f = Open()
+                f.SelectNew.PerformClick()
+                f.txt_kifu2.Text = "f5d6c3"
+                f.file_exe3.PerformClick()
+                For i = 1 To 3
+                    f.forward_exe.PerformClick()
+                Next
+                f.rd_c_black.Checked = True
+                f.start_exe.PerformClick()
+                ClickMove(f, "d3")
+                ClickMove(f, "c4")
+                f.send_exe.PerformClick()
+                Press(f, "a1")
+                Assert.Equal(After("f5d6c3d3"), Board(f))
+                ClickMove(f, "c4")
+                Assert.Equal({"a1に送りました", "終了です", "パーフェクトです！"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4"), Boards(1))
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Job 10: with Show checked a record button replays its moves by itself.
     ''' </summary>
     <Fact>
