@@ -209,4 +209,21 @@ Module Driver
         Next
     End Sub
 
+    ''' <summary>
+    ''' "New", a record stepped to its end, Your Color, "Start" and the answer moves clicked.
+    ''' </summary>
+    Public Sub Prepare(ByVal f As Form1, ByVal moves As String, ByVal colour As RadioButton, ByVal answer As String)
+        f.SelectNew.PerformClick()
+        f.txt_kifu2.Text = moves
+        f.file_exe3.PerformClick()
+        For i = 1 To moves.Length \ 2
+            f.forward_exe.PerformClick()
+        Next
+        colour.Checked = True
+        f.start_exe.PerformClick()
+        For i = 0 To answer.Length - 2 Step 2
+            ClickMove(f, answer.Substring(i, 2))
+        Next
+    End Sub
+
 End Module

@@ -28,21 +28,6 @@ Public Class MakingTests
     End Sub
 
     ''' <summary>
-    ''' "New", a record stepped to its end, Your Color, "Start" and the answer clicked.
-    ''' </summary>
-    Private Sub Prepare(ByVal f As Form1, ByVal moves As String, ByVal colour As RadioButton, ByVal answer As String)
-        f.SelectNew.PerformClick()
-        f.txt_kifu2.Text = moves
-        f.file_exe3.PerformClick()
-        For i = 1 To moves.Length \ 2
-            f.forward_exe.PerformClick()
-        Next
-        colour.Checked = True
-        f.start_exe.PerformClick()
-        ClickMove(f, answer)
-    End Sub
-
-    ''' <summary>
     ''' Job 2: a game record stepped forward and back from a fresh start.
     ''' </summary>
     <Fact>

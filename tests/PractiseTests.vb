@@ -69,16 +69,7 @@ Public Class PractiseTests
     Public Sub PlaysTheOpponentsFirstMove()
         Run(Sub()
                 Dim f = Open()
-                f.SelectNew.PerformClick()
-                f.txt_kifu2.Text = "f5d6c3"
-                f.file_exe3.PerformClick()
-                For i = 1 To 3
-                    f.forward_exe.PerformClick()
-                Next
-                f.rd_c_black.Checked = True
-                f.start_exe.PerformClick()
-                ClickMove(f, "d3")
-                ClickMove(f, "c4")
+                Prepare(f, "f5d6c3", f.rd_c_black, "d3c4")
                 f.send_exe.PerformClick()
                 Press(f, "a1")
                 Assert.Equal(After("f5d6c3d3"), Board(f))
