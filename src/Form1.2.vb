@@ -687,6 +687,7 @@ Partial Public Class Form1
         rnd_num = Int(o_data_hairetu * Rnd() + 1)
         c = o_rows(rnd_num)
         select_index = c
+        selected_y = c
         CType(sender, Button).Text = memo(b, c) & "(" & kifu_count(b, c) & ")"
 
         pic_data = halfway_pic_data(b, c)

@@ -543,6 +543,7 @@ Partial Public Class Form1
         mode = 1
         lbl_now_button.Text = "nothing"
         file_exe3.Enabled = True
+        Number = 0
     End Sub
 
     Private Sub SelectPic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectPic.Click
@@ -663,6 +664,7 @@ Partial Public Class Form1
         number_show()
         txt_kifu.Text = kifu_line
         Line_data = kifu_line
+        Number = 0
     End Sub
 
 End Class

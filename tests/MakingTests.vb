@@ -84,6 +84,10 @@ Public Class MakingTests
                 ClickMove(f, "a1")
                 Assert.Equal("f6", f.txt_kifu.Text)
                 Assert.Empty(Messages)
+                ' Clicks on a taken square count as moves; "New" starts the count afresh.
+                For i = 1 To 45
+                    ClickMove(f, "d4")
+                Next
                 ' After White's c1 Black has no move: White moves again.
                 SetUp(f, "b1f8g8", "a1h8", f.rd_white, f.rd_c_white)
                 ClickMove(f, "c1")
@@ -123,6 +127,13 @@ Public Class MakingTests
     Public Sub LoadsAWzFile()
         Run(Sub()
                 Dim f = Open()
+                ' Clicks on a taken square count as moves; "wz.text" starts the count afresh.
+                LoadWz(f, "f5d6c3d3c4", False, After("f5d6c3d3c4"))
+                f.rd_c_white.Checked = True
+                f.start_exe.PerformClick()
+                For i = 1 To 45
+                    ClickMove(f, "d4")
+                Next
                 LoadWz(f, "f5d6c3d3c4", False, After("f5d6c3d3c4"))
                 Assert.Equal(After("f5d6c3d3c4"), Board(f))
                 Assert.True(f.rd_white.Checked)

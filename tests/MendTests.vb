@@ -24,7 +24,8 @@ Public Class MendTests
     End Sub
 
     ''' <summary>
-    ''' A group's button practises one of its records, leaving out those whose memo holds "!".
+    ''' A group's button practises one of its records, leaving out those whose memo holds "!",
+    ''' and counts the practice on that record.
     ''' </summary>
     <Fact>
     Public Sub GroupButtonPractisesARecordWithoutMark()
@@ -33,9 +34,13 @@ Public Class MendTests
                 Press(f, "c_sum")
                 Assert.Equal("q4(0)", Find(Of Button)(f, "c_sum").Text)
                 Assert.Equal(After("f5d6c3d3"), Board(f))
-                ClickMove(f, "c4")
-                Assert.Equal({"終了です", "パーフェクトです！"}, Messages)
-                Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
+                ClickMove(f, "c3")
+                Assert.Equal({"!", "終了です", "1回間違えました"}, Messages)
+                Assert.Equal(After("f5d6c3d3c4f4"), Boards(1))
+                Assert.Equal({"1", "1"}, Record("c2").Skip(2).Take(2))
+                Assert.Equal({"0", "0"}, Record("c16").Skip(2).Take(2))
+                Assert.Equal("q4(1)", Find(Of Button)(f, "c2").Text)
+                Assert.Equal(Color.SkyBlue, Find(Of Button)(f, "c2").BackColor)
             End Sub)
     End Sub
 
