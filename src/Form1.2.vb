@@ -580,16 +580,16 @@ Partial Public Class Form1
 
     End Sub
     ''' <summary>
-    ''' Stores the first empty kifu_data slot found from (insert1, insert2) in brock_end1 and
-    ''' brock_end2; if none is empty they keep their previous values. input_data runs first so the
-    ''' search sees the stored data.
+    ''' Stores the first empty kifu_data slot found from (insert1, insert2), and from row 1 in the
+    ''' later groups, in brock_end1 and brock_end2; if none is empty they keep their previous
+    ''' values. input_data runs first so the search sees the stored data.
     ''' </summary>
     Sub brock_out()
         Dim kifu_brock As Boolean = False
         Dim hairetu1 As String
         Call input_data()
         For hairetu3 = insert1 To folda_data_no * folda_no
-            For hairetu4 = insert2 To colum_data - 1 'insert2からcolum_data-1
+            For hairetu4 = If(hairetu3 = insert1, insert2, 1) To colum_data - 1 'insert2からcolum_data-1
                 hairetu1 = kifu_data(hairetu3, hairetu4)
                 If hairetu1 = "" Then
                     brock_end1 = hairetu3
@@ -653,7 +653,8 @@ Partial Public Class Form1
         Dim al As String
         Dim al2 As String
         al = CType(sender, Button).Name
-        al2 = Mid(al, 1, 1)
+        ' The group prefix is the name before "_sum", so "ab_sum" gives "ab".
+        al2 = Mid(al, 1, InStr(al, "_") - 1)
         For k0 = 1 To 80
             If al_c(k0) = al2 Then
                 b = k0

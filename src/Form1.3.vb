@@ -330,7 +330,7 @@ Partial Public Class Form1
                     kifu_data(brock_end1, j) = kifu_data2(brock_end1, j - 1)
                     ck(brock_end1, j) = ck2(brock_end1, j - 1)
                     rec(brock_end1, j) = rec2(brock_end1, j - 1)
-                    trap_num(brock_end1, j) = trap_num(brock_end1, j - 1)
+                    trap_num(brock_end1, j) = trap_num2(brock_end1, j - 1)
                 End If
             Next j
         Else
@@ -358,7 +358,7 @@ Partial Public Class Form1
                         kifu_data(i, j) = kifu_data2(i, j - 1)
                         ck(i, j) = ck2(i, j - 1)
                         rec(i, j) = rec2(i, j - 1)
-                        trap_num(i, j) = trap_num(i, j - 1)
+                        trap_num(i, j) = trap_num2(i, j - 1)
                     ElseIf i >= insert1 + 1 And i <= brock_end1 And j = 1 Then
                         ' Column 26 is taken as the last shifting column of the previous row. The
                         ' slot there moves to column 1 of this row. This agrees with colum_data -
@@ -372,8 +372,8 @@ Partial Public Class Form1
                         kifu_data(i, j) = kifu_data2(i - 1, 26)
                         ck(i, j) = ck2(i - 1, 26)
                         rec(i, j) = rec2(i - 1, 26)
-                        trap_num(i, j) = trap_num(i - 1, 26)
-                    ElseIf i >= insert1 + 1 And i <= brock_end1 And j > 1 And j <= colum_data - 1 Then
+                        trap_num(i, j) = trap_num2(i - 1, 26)
+                    ElseIf i >= insert1 + 1 And i <= brock_end1 And j > 1 And j <= colum_data - 1 And (i < brock_end1 Or j <= brock_end2) Then
                         kifu_count(i, j) = kifu_count2(i, j - 1)
                         mistake_num(i, j) = mistake_num2(i, j - 1)
                         memo(i, j) = memo2(i, j - 1)
@@ -383,7 +383,7 @@ Partial Public Class Form1
                         kifu_data(i, j) = kifu_data2(i, j - 1)
                         ck(i, j) = ck2(i, j - 1)
                         rec(i, j) = rec2(i, j - 1)
-                        trap_num(i, j) = trap_num(i, j - 1)
+                        trap_num(i, j) = trap_num2(i, j - 1)
                     End If
                 Next j
             Next i

@@ -275,7 +275,7 @@ Public Class MakingTests
 
     ''' <summary>
     ''' "Insert" on a group's second last record moves its last record to the next group's first
-    ''' slot and the next group's records one on.
+    ''' slot and the next group's records one on, up to its first free slot.
     ''' </summary>
     <Fact>
     Public Sub InsertMovesRecordsAcrossTheGroupEnd()
@@ -284,6 +284,8 @@ Public Class MakingTests
                 Press(f, "a25")
                 f.insert_exe.PerformClick()
                 Assert.Equal({"q25", "", "q26", "q2"}, {"a25", "a26", "b1", "b2"}.Select(Function(n) Record(n)(4)))
+                ' The next group's free b2 ends the move: its later records and the group after stay.
+                Assert.Equal({"", "q8", "q9", "q3!"}, {"b3", "b25", "b26", "c1"}.Select(Function(n) Record(n)(4)))
             End Sub)
     End Sub
 

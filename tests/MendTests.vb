@@ -41,6 +41,10 @@ Public Class MendTests
                 Assert.Equal({"0", "0"}, Record("c16").Skip(2).Take(2))
                 Assert.Equal("q4(1)", Find(Of Button)(f, "c2").Text)
                 Assert.Equal(Color.SkyBlue, Find(Of Button)(f, "c2").BackColor)
+                ' A group with a two-letter name, on the fourth tab.
+                Find(Of TabControl)(f, "TabControl1").SelectedIndex = 3
+                Press(f, "ab_sum")
+                Assert.Equal("q7(0)", Find(Of Button)(f, "ab_sum").Text)
             End Sub)
     End Sub
 
