@@ -336,15 +336,15 @@ Partial Public Class Form1
 
             Else
 
-                ' Without ck_mode, a click is a normal move for Turn and is recorded by kifu only
-                ' when Put accepts it.
+                ' Without ck_mode, a click is a normal move for Turn and is counted and recorded by
+                ' kifu only when Put accepts it.
                 end_status = False
 
                 p = PictureBox1.PointToClient(Cursor.Position)
 
-                Number += 1
                 CellFromPoint(p.X, p.Y, upside)
                 If Grid.Put(Turn, X_Now, Y_Now, upside) Then
+                    Number += 1
                     Dim cell As Cell = Grid.CellFromPoint(p.X, p.Y, upside)
                     cell.Status = Turn
                     ChangeTurn()
@@ -540,10 +540,10 @@ Partial Public Class Form1
                 Loop
             Else
             End If
-' Reached after auto-play or directly after a pass to the player. end_status is cleared here even
-' when a game ending above had set it.
+' Reached after auto-play or directly after a pass to the player. The board is enabled again only
+' when no game ending above has set end_status, which is cleared here.
 PP:
-            PictureBox1.Enabled = True
+            If end_status = False Then PictureBox1.Enabled = True
             end_status = False
         End If
 

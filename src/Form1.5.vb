@@ -26,10 +26,10 @@ Partial Public Class Form1
                 Turn = CellStatus.White
             End If
 
-            For Number_beg = 1 To Max
+            For Number_beg = Number + 1 To Max
                 ' Number is incremented before it is used, so replay starts at move Number + 1 and
                 ' continues from wherever Number was left, for example from kifu_data_n in
-                ' Black_exe.
+                ' Black_exe, up to the last move of the record.
                 Number = Number + 1
                 If rd_output_mode.Checked = True Then
                     ' Replay runs on the UI thread, so DoEvents is what lets the board repaint
@@ -72,7 +72,7 @@ Partial Public Class Form1
                 Turn = CellStatus.White
             End If
 
-            For kifu_beg = 1 To Max
+            For kifu_beg = Number + 1 To Max
                 Number = Number + 1
                 If rd_output_mode.Checked = True Then
                     Application.DoEvents()
@@ -116,7 +116,7 @@ Partial Public Class Form1
                 Turn = CellStatus.White
             End If
 
-            For Number_beg = 1 To Max
+            For Number_beg = Number + 1 To Max
                 Number = Number + 1
                 If rd_output_mode.Checked = True Then
                     Application.DoEvents()
@@ -243,7 +243,7 @@ Partial Public Class Form1
     Private Sub forward_exe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles forward_exe.Click
         Dim c_str As String
 
-        If rd_input_mode.Checked = True And Number >= 0 Then
+        If rd_input_mode.Checked = True And Number >= 0 And Number < Max Then
             Number = Number + 1
             thisCell_s = Grid.Cells(Cell_x(Number), cell_y(Number))
             If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then

@@ -10,6 +10,11 @@ Imports System.Threading
 ''' </summary>
 Module Driver
 
+    ''' <summary>
+    ''' A game of 45 moves without a pass.
+    ''' </summary>
+    Public Const Game As String = "f5f4c3d6g4e3d7c7d3e7e2g3e6e1f1h4d1g6f6c4d8b3g5c5f7h6d2c2b5e8f2c6f8g7f3g1b4a4a3a2h3b2g8h8b8c1"
+
     Public Messages As New List(Of String)
     Public Dialogs As New List(Of Form)
     ''' <summary>

@@ -47,6 +47,13 @@ Public Class MakingTests
                 Assert.Equal(After("f5d6"), Board(f))
                 Assert.Equal("2", f.lbl_nm.Text)
                 Assert.True(f.rd_black.Checked)
+                ' ">" after the last move does nothing.
+                For i = 1 To 6
+                    f.forward_exe.PerformClick()
+                Next
+                Assert.True(f.rd_white.Checked)
+                f.back_exe.PerformClick()
+                Assert.Equal(After("f5d6c3d3c4f4"), Board(f))
                 Assert.Empty(Messages)
             End Sub)
     End Sub
@@ -84,10 +91,11 @@ Public Class MakingTests
                 ClickMove(f, "a1")
                 Assert.Equal("f6", f.txt_kifu.Text)
                 Assert.Empty(Messages)
-                ' Clicks on a taken square count as moves; "New" starts the count afresh.
-                For i = 1 To 45
-                    ClickMove(f, "d4")
-                Next
+                ' A click that plays no move is not counted, so Till ends no earlier than the 45th
+                ' move; "New" starts the count afresh.
+                Prepare(f, Game.Substring(0, 86), f.rd_c_white, "a1h8")
+                Assert.Equal("h8", f.txt_kifu.Text)
+                Assert.Empty(Messages)
                 ' After White's c1 Black has no move: White moves again.
                 SetUp(f, "b1f8g8", "a1h8", f.rd_white, f.rd_c_white)
                 ClickMove(f, "c1")
@@ -127,12 +135,11 @@ Public Class MakingTests
     Public Sub LoadsAWzFile()
         Run(Sub()
                 Dim f = Open()
-                ' Clicks on a taken square count as moves; "wz.text" starts the count afresh.
-                LoadWz(f, "f5d6c3d3c4", False, After("f5d6c3d3c4"))
-                f.rd_c_white.Checked = True
-                f.start_exe.PerformClick()
-                For i = 1 To 45
-                    ClickMove(f, "d4")
+                ' A game stepped to its 44th move; "wz.text" starts the move count afresh.
+                f.txt_kifu2.Text = Game
+                f.file_exe3.PerformClick()
+                For i = 1 To 44
+                    f.forward_exe.PerformClick()
                 Next
                 LoadWz(f, "f5d6c3d3c4", False, After("f5d6c3d3c4"))
                 Assert.Equal(After("f5d6c3d3c4"), Board(f))

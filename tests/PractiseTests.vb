@@ -20,6 +20,8 @@ Public Class PractiseTests
                 Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
                 Assert.Equal("q1(1)", Find(Of Button)(f, "a1").Text)
                 Assert.Equal({"1", "0"}, Record("a1").Skip(2).Take(2))
+                ' The ended problem takes no more clicks.
+                Assert.False(f.PictureBox1.Enabled)
             End Sub)
     End Sub
 
@@ -91,6 +93,31 @@ Public Class PractiseTests
                 Press(f, "a1")
                 Assert.Equal({"終了です"}, Messages)
                 Assert.Equal(After("f5d6c3d3c4f4"), Boards(0))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A problem from late in a game is shown to the end of its record, by "Black(n)" in input
+    ''' mode and by its button.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowsALateProblemToTheEndOfItsRecord()
+        Run(Sub()
+                Dim f = Open()
+                Prepare(f, Game.Substring(0, 60), f.rd_c_black, Game.Substring(60, 20))
+                f.send_exe.PerformClick()
+                f = Open(Nothing)
+                ' A move typed in Initial Move on the start board, and deleted, leaves input mode.
+                f.txt_kifu.Text = "f5"
+                f.txt_kifu.Text = ""
+                f.ck_show.Checked = True
+                f.TrackBar1.Value = 0
+                f.Black_exe.PerformClick()
+                Assert.Equal(After(Game.Substring(0, 80)), Board(f))
+                f.TrackBar1.Value = 2000
+                Press(f, "a1")
+                Assert.Equal({"終了です", "終了です"}, Messages)
+                Assert.Equal(After(Game.Substring(0, 80)), Board(f))
             End Sub)
     End Sub
 
@@ -227,9 +254,8 @@ Public Class PractiseTests
                 Assert.Equal({" 3対 61で白の勝ち", "パーフェクトです！", " 3対 1で黒の勝ち", "パーフェクトです！", " 3対 0で黒の勝ち", "パーフェクトです！"}, Messages)
                 Messages.Clear()
                 Boards.Clear()
-                Dim game = "f5f4c3d6g4e3d7c7d3e7e2g3e6e1f1h4d1g6f6c4d8b3g5c5f7h6d2c2b5e8f2c6f8g7f3g1b4a4a3a2h3b2g8h8b8c1"
                 f.SelectNew.PerformClick()
-                f.txt_kifu2.Text = game
+                f.txt_kifu2.Text = Game
                 f.file_exe3.PerformClick()
                 For i = 1 To 44
                     f.forward_exe.PerformClick()
@@ -237,7 +263,7 @@ Public Class PractiseTests
                 Assert.Empty(Messages)
                 f.forward_exe.PerformClick()
                 Assert.Equal({"終了です", "パーフェクトです！"}, Messages)
-                Assert.Equal(After(game.Substring(0, 90)), Boards(0))
+                Assert.Equal(After(Game.Substring(0, 90)), Boards(0))
             End Sub)
     End Sub
 
