@@ -488,6 +488,8 @@ Partial Public Class Form1
                     x2 = Comb_2.SelectedIndex
                 End If
             End If
+            ' No free slot was found: nothing is stored.
+            If x1 = 0 Then GoTo 1100
 1000:
             str2 = txt_pic.Text
 
@@ -546,9 +548,10 @@ Partial Public Class Form1
                 End If
 
             End If
-            ' Newlines are stripped so the memo stays on one line. An empty memo is stored as
-            ' "dummy", so a saved slot never has an empty memo.
-            txt_memo.Text = txt_memo.Text.Replace(System.Environment.NewLine, "")
+            ' Newlines are stripped so the memo stays on one line, and commas are made full-width
+            ' so it stays one field of the file. An empty memo is stored as "dummy", so a saved
+            ' slot never has an empty memo.
+            txt_memo.Text = txt_memo.Text.Replace(System.Environment.NewLine, "").Replace(",", "，")
             If txt_memo.Text.Length = 0 Then
                 memo(x1, x2) = "dummy"
             Else

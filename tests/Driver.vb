@@ -148,7 +148,7 @@ Module Driver
     ''' The data file's line of a record, such as "a1", split into its fields.
     ''' </summary>
     Public Function Record(ByVal name As String) As String()
-        Return File.ReadAllLines(DataFile).Select(Function(l) l.Split(","c)).First(Function(r) r.Length > 8 AndAlso r(1) = name)
+        Return File.ReadAllLines(DataFile, Text.Encoding.GetEncoding("Shift-JIS")).Select(Function(l) l.Split(","c)).First(Function(r) r.Length > 8 AndAlso r(1) = name)
     End Function
 
     ''' <summary>

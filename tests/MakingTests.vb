@@ -116,11 +116,11 @@ Public Class MakingTests
                 Dim f = Open()
                 SetUp(f, "d5e4f5e5", "d4", f.rd_white, f.rd_c_white)
                 ClickMove(f, "f6")
-                f.txt_memo.Text = "first problem"
+                f.txt_memo.Text = "first, problem"
                 f.send_exe.PerformClick()
                 Assert.Equal({"b1に送りました"}, Messages)
-                Assert.Equal("first problem(0)", Find(Of Button)(f, "b1").Text)
-                Assert.Equal({"first problem", Position & "OO", "f6", "*", "f6"}, Record("b1").Skip(4))
+                Assert.Equal("first， problem(0)", Find(Of Button)(f, "b1").Text)
+                Assert.Equal({"first， problem", Position & "OO", "f6", "*", "f6"}, Record("b1").Skip(4))
                 SetUp(f, "d5e4f5e5", "d4", f.rd_white, f.rd_c_white)
                 f.send_exe.PerformClick()
                 Assert.Equal({"記録したい棋譜は、Initial Move に入れてください", "処理を中止します"}, Messages.Skip(1))
@@ -277,6 +277,16 @@ Public Class MakingTests
                 Assert.Equal(After("f5d6c3") & "OO", Record("b2")(5))
                 Assert.Equal("dummy", Record("e4")(4))
                 Assert.Equal("q1", Record("a1")(4))
+                ' With every slot of the odd groups taken, a Black player's problem is not stored.
+                Dim lines = File.ReadAllLines(DataFile)
+                For k = 49 To 49 + 40 * 27 - 1
+                    If ((k - 49) \ 27) Mod 2 = 0 Then lines(k) = lines(k).Replace(",0,0,,,", ",0,0,," & New String("-"c, 64) & ",")
+                Next
+                File.WriteAllLines(DataFile, lines)
+                f = Open(Nothing)
+                Prepare(f, "f5d6c3d3", f.rd_c_black, "c4")
+                f.send_exe.PerformClick()
+                Assert.Equal({"処理を中止します"}, Messages)
             End Sub)
     End Sub
 
