@@ -219,7 +219,7 @@ Partial Public Class Form1
             If txt_pic.Text = "" Then
                 If output_s() = False Then
                     MsgBox("中断します")
-                    Stop
+                    Exit Sub
                 End If
             End If
             txt_kifu.Clear()

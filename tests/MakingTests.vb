@@ -166,6 +166,11 @@ Public Class MakingTests
                 f.reshow_pic.PerformClick()
                 Assert.Equal(Position, Board(f))
                 Assert.Equal("", f.txt_kifu.Text)
+                ' Without a side to move it stops and stays in Set Mode.
+                f.SelectNew.PerformClick()
+                f.reshow_pic.PerformClick()
+                Assert.Equal({"初期設定局面の手番が設定されていません。", "中断します"}, Messages)
+                Assert.True(f.ck_mode.Checked)
             End Sub)
     End Sub
 
