@@ -46,6 +46,9 @@ Public Class Pictures
     Private Sub PictureBox1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PictureBox1.DragEnter
 
         ' Only the first dropped path is used, and the image loads as soon as the drag enters.
+        ' Anything but files is refused.
+        If Not e.Data.GetDataPresent(DataFormats.FileDrop) Then Return
+        e.Effect = DragDropEffects.Copy
         fileNames = CType(e.Data.GetData(DataFormats.FileDrop, False), String())
         ', ファイルのパスが複数取れる
         With PictureBox1
@@ -63,7 +66,8 @@ Public Class Pictures
             filename, System.IO.FileMode.Open,
             System.IO.FileAccess.Read)
         'Imageオブジェクトを作成
-        Dim img As Image = Image.FromStream(fs)
+        ' A copy, which does not need the stream once it is closed.
+        Dim img As Image = New Bitmap(Image.FromStream(fs))
         'ファイルを閉じる
         fs.Close()
 
@@ -119,6 +123,7 @@ Public Class Pictures
         ePos = e
 
         g.Dispose()
+        p.Dispose()
 
 
     End Sub
@@ -130,9 +135,13 @@ Public Class Pictures
         clear()
 
         ' パラメータ値オーバーフローエラー防止(左クリック以外ならマウスアップイベントから抜ける)
-        If Not e.Button = MouseButtons.Left Then
+        ' Without an image there is nothing to read.
+        If Not e.Button = MouseButtons.Left OrElse PictureBox1.Image Is Nothing Then
             Return
         End If
+        ' A drag that ends past the image is cut at its edge, so every sample lies on the image.
+        ePos = New MouseEventArgs(ePos.Button, ePos.Clicks, Math.Min(ePos.X, PictureBox1.Image.Width),
+                                  Math.Min(ePos.Y, PictureBox1.Image.Height), ePos.Delta)
 
         PictureBox1.Refresh()
 
@@ -145,6 +154,7 @@ Public Class Pictures
         ' 矩形を描画
         g.DrawRectangle(p, sPos.X, sPos.Y, (ePos.X - sPos.X), (ePos.Y - sPos.Y))
         g.Dispose()
+        p.Dispose()
         Dim rc As Rectangle = New Rectangle(sPos.X, sPos.Y, (ePos.X - sPos.X), (ePos.Y - sPos.Y))
 
         Dim result As Boolean

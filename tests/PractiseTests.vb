@@ -312,15 +312,25 @@ Public Class PractiseTests
                 AddHandler p.AnswerChanged, Sub(s, e) answers.Add(e.Answer)
                 p.Show()
                 Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {image}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+                Dim drag = Sub(x As Integer, y As Integer)
+                               Raise(p.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                               Raise(p.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, x, y, 0))
+                               Raise(p.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                           End Sub
+                ' A drag before any image, and text dragged over the box, are refused.
+                drag(400, 400)
+                Raise(p.PictureBox1, "OnDragEnter", New DragEventArgs(New DataObject(DataFormats.Text, "f5"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None))
+                Assert.Equal("", p.txt_ans.Text)
                 Raise(p.PictureBox1, "OnDragEnter", drop)
                 Raise(p.PictureBox1, "OnDragDrop", drop)
-                Raise(p.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-                Raise(p.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 400, 400, 0))
-                Raise(p.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 400, 400, 0))
+                drag(400, 400)
                 ' 58 empty squares, an even number: "*".
                 Assert.Equal(position & "*", p.txt_ans.Text)
                 Assert.Equal(position & "*", Clipboard.GetText())
                 Assert.Equal(position & "*", answers.Last())
+                ' A drag that ends past the image is cut at its edge.
+                drag(450, 450)
+                Assert.Equal(position & "*", p.txt_ans.Text)
                 p.Clear_exe.PerformClick()
                 Assert.Equal("", p.txt_ans.Text & p.lbl_file_name.Text)
             End Sub)
