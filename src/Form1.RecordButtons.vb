@@ -75,10 +75,7 @@ Partial Public Class Form1
                     For Each con2 As Control In dic.Values
                         If TypeOf con2 Is Button Then
                             If con2.Name = tst3 Then
-
-                                Dim c As New Class1
                                 AddHandler con2.Click, AddressOf Button_Click
-                                c.CauseSomeEvent()
                             End If
                         End If
                     Next
@@ -87,10 +84,7 @@ Partial Public Class Form1
                     For Each con2 As Control In dic.Values
                         If TypeOf con2 Is CheckBox Then
                             If con2.Name = tst2 Then
-
-                                Dim c As New Class1
                                 AddHandler con2.Click, AddressOf CheckBoxa_CheckedChanged
-                                c.CauseSomeEvent()
                             End If
                         End If
                     Next
@@ -100,10 +94,7 @@ Partial Public Class Form1
                     For Each con2 As Control In dic.Values
                         If TypeOf con2 Is Button Then
                             If con2.Name = tst4 Then
-
-                                Dim d As New Class1
                                 AddHandler con2.Click, AddressOf Button_Click2
-                                d.CauseSomeEvent()
                             End If
                         End If
                     Next
