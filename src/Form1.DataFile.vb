@@ -9,11 +9,8 @@ Partial Public Class Form1
     Sub input_data()
         Dim flag As Boolean
         Dim RStr() As String
-        Dim index_str() As String
         Dim White_line As String
         flag = False
-        Dim sEncode As System.Text.Encoding = _
-            System.Text.Encoding.GetEncoding("Shift-JIS")
         Dim file_exe As String
         file_exe = Application.StartupPath & "\reversi_data.csv"
         white_sum = 0
@@ -65,7 +62,6 @@ Partial Public Class Form1
             upside2 = 1
         End If
         reader.ReadLine()
-        ReDim index_str(folda_data_no)
         Dim m As Integer = 0
         For i = 1 To folda_data_no * folda_no
             For j = 1 To colum_data
@@ -237,18 +233,13 @@ Partial Public Class Form1
                 writer.Write(",")
                 writer.Write(memo(i, j))
                 writer.Write(",")
-                Dim n_k As Integer
-                n_k = 0
                 ' A board equal to either of these strings is saved as an empty field.
-                If halfway_pic_data(i, j) = CStr("OOOOOOOOOOOOOOOOOOOOOOOOOOO") Then
+                If halfway_pic_data(i, j) = "OOOOOOOOOOOOOOOOOOOOOOOOOOO" Then
                     halfway_pic_data(i, j) = ""
-                    n_k = 1
                 End If
-                If halfway_pic_data(i, j) = CStr("O") Then
+                If halfway_pic_data(i, j) = "O" Then
                     halfway_pic_data(i, j) = ""
-                    n_k = 1
                 End If
-                n_k = 0
                 ' The two color characters are appended so that the saved field has the
                 ' 66-character layout input_data reads. An empty board is saved without them.
                 If halfway_pic_data(i, j) <> "" Then
@@ -282,8 +273,6 @@ Partial Public Class Form1
     End Sub
 
     Sub output_data_i()
-        Dim mym As Integer = 0
-        Dim nnn As String = ""
         ' The file is reloaded first, so the copies below hold the saved state. The shift reads
         ' old values from the copies while the first set of arrays is rewritten.
         Call input_data()
@@ -586,8 +575,6 @@ Partial Public Class Form1
         Dim file_exe As String
         Dim r_Line(8) As String
         Dim r_pic(8, 8) As Integer
-        Dim sEncode As System.Text.Encoding = _
-             System.Text.Encoding.GetEncoding("Shift-JIS")
         file_exe = Application.StartupPath & "\wz.txt"
         Dim i As Integer
         Dim j As Integer
@@ -609,7 +596,7 @@ Partial Public Class Form1
         reader.ReadLine()
         InputB = reader.ReadLine
         ' "##" at characters 6 and 7 means black moves. Anything else means white.
-        If Mid(InputB, 6, 2) = CStr("##") Then
+        If Mid(InputB, 6, 2) = "##" Then
             move_p = 1
             rd_black.Checked = True
         Else
@@ -630,9 +617,9 @@ Partial Public Class Form1
                 ' two-character mark. j = 1 reads columns 4-5 and j = 8 reads columns 25-26. "##"
                 ' is black, "()" is white, and anything else is empty.
                 w_c = Mid(r_Line(i), 4 + 3 * (j - 1), 2)
-                If w_c = CStr("##") Then
+                If w_c = "##" Then
                     r_pic(i, j) = 1
-                ElseIf w_c = CStr("()") Then
+                ElseIf w_c = "()" Then
                     r_pic(i, j) = 2
                 Else
                     r_pic(i, j) = 0

@@ -40,8 +40,6 @@ Partial Public Class Form1
                 Turn = CellStatus.White
             End If
 
-            Dim cell2 As Cell = Grid.Cells(Cell_x(Number), cell_y(Number))
-
             If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then
                 xp_n = Cell_x(Number)
                 yp_n = cell_y(Number)
@@ -85,13 +83,13 @@ Partial Public Class Form1
         If Number >= Val(Comb_till.Text) And Grid(CellStatus.Nothing) <> 0 Then
 
             If multiple_try Then
-                Dim ua = MsgBox("終了です")
+                MsgBox("終了です")
                 end_exe2()
             ElseIf double_try Then
-                Dim ua = MsgBox("終了です")
+                MsgBox("終了です")
                 end_exe2()
             Else
-                Dim ua = MsgBox("終了です")
+                MsgBox("終了です")
                 end_exe()
             End If
 
@@ -100,7 +98,7 @@ Partial Public Class Form1
         ElseIf Grid(CellStatus.Nothing) = 0 Then '決着がついた場合
 
             If Grid(CellStatus.Black) > Grid(CellStatus.White) Then
-                Dim ua = MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で黒の勝ち")
+                MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で黒の勝ち")
                 If double_exe = False Then
                     end_exe()
                 Else
@@ -108,7 +106,7 @@ Partial Public Class Form1
                 End If
                 num_count += 1
             ElseIf Grid(CellStatus.Black) < Grid(CellStatus.White) Then
-                Dim ua = MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で白の勝ち")
+                MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で白の勝ち")
                 If double_exe = False Then
                     end_exe()
                 Else
@@ -116,7 +114,7 @@ Partial Public Class Form1
                 End If
                 num_count += 1
             Else
-                Dim ua = MsgBox("引き分け")
+                MsgBox("引き分け")
                 If double_exe = False Then
                     end_exe()
                 Else
@@ -129,7 +127,7 @@ Partial Public Class Form1
                                                             Then
 
             If Grid(CellStatus.Black) > Grid(CellStatus.White) Then
-                Dim ua = MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で黒の勝ち")
+                MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で黒の勝ち")
                 If double_exe = False Then
                     end_exe()
                 Else
@@ -137,7 +135,7 @@ Partial Public Class Form1
                 End If
                 num_count += 1
             ElseIf Grid(CellStatus.Black) < Grid(CellStatus.White) Then
-                Dim ua = MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で白の勝ち!")
+                MsgBox(Str(Grid(CellStatus.Black)) + "対" + Str(Grid(CellStatus.White)) + "で白の勝ち!")
                 If double_exe = False Then
                     end_exe()
                 Else
@@ -145,7 +143,7 @@ Partial Public Class Form1
                 End If
                 num_count += 1
             Else
-                Dim ua = MsgBox("引き分け")
+                MsgBox("引き分け")
                 If double_exe = False Then
                     end_exe()
                 Else
@@ -154,7 +152,7 @@ Partial Public Class Form1
                 num_count += 1
             End If
         ElseIf Grid(CellStatus.Black) = 0 Then
-            Dim ua = MsgBox("白の勝ち")
+            MsgBox("白の勝ち")
             If double_exe = False Then
                 end_exe()
             Else
@@ -162,7 +160,7 @@ Partial Public Class Form1
             End If
             num_count += 1
         ElseIf Grid(CellStatus.White) = 0 Then
-            Dim ua = MsgBox("黒の勝ち")
+            MsgBox("黒の勝ち")
             If double_exe = False Then
                 end_exe()
             Else
@@ -181,7 +179,7 @@ Partial Public Class Form1
             End If
 
             If Grid.PuttableCount(Turn) = 0 Then
-                Dim ua = MsgBox("パスです")
+                MsgBox("パスです")
                 If Turn = CellStatus.Black Then
                     Turn = CellStatus.White
                     CellStatus_now = CellStatus.White
@@ -206,9 +204,9 @@ Partial Public Class Form1
 
         If input_mode <> 5 Then
             If error_num > 0 Then
-                Dim ua = MsgBox(error_num & "回間違えました")
+                MsgBox(error_num & "回間違えました")
             Else
-                Dim ua = MsgBox("パーフェクトです！")
+                MsgBox("パーフェクトです！")
             End If
         End If
         end_status = True
@@ -381,9 +379,8 @@ Partial Public Class Form1
 
                     ' A wrong click counts one mistake and the recorded move is played instead, so
                     ' the board stays on the record.
-                    Dim ua = MsgBox("!")
+                    MsgBox("!")
                     error_num += 1
-                    Dim cell2 As Cell = Grid.Cells(Cell_x(Number), cell_y(Number))
 
                     If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then
                         xp_n = Cell_x(Number)
@@ -394,7 +391,7 @@ Partial Public Class Form1
                 End If
 
                 If end_status = False And Number = Max Then
-                    Dim ua = MsgBox("終了です")
+                    MsgBox("終了です")
                     end_exe()
                 End If
 
@@ -412,7 +409,7 @@ Partial Public Class Form1
 
                     If X_Now = X_Now_P And Y_Now = Y_Now_P Then
                     Else
-                        Dim ua = MsgBox("!")
+                        MsgBox("!")
                         error_num += 1
                     End If
 
@@ -444,7 +441,7 @@ Partial Public Class Form1
                     ' When no group matches, the mistake is counted and a random group is played,
                     ' so the game still follows one of the records.
                     If select_c = 0 Then
-                        Dim ua = MsgBox("!")
+                        MsgBox("!")
                         error_num += 1
 
                         If group_no > 1 Then
@@ -453,12 +450,6 @@ Partial Public Class Form1
                             ' Rnd 0.7 give Int(3.1) = 3.
                             Dim grp_no As Integer = Int(group_no * Rnd() + 1)
                             selected_group = grp_no
-
-                            Dim m As String
-                            m = ""
-                            For i = 1 To group_no - 1
-                                m = m & group_data(i) & ","
-                            Next i
 
                             defined_item_max = group_item_max(grp_no)
                             For j = 1 To defined_item_max
@@ -481,8 +472,6 @@ Partial Public Class Form1
                 XPoint_Get(defined_item_data)
                 YPoint_Get(defined_item_data)
 
-                Dim ccell As Cell = Grid.Cells(X_Now_P, Y_Now_P)
-
                 If Grid.Put(Turn, X_Now_P, Y_Now_P, upside) Then
                     xp_n = X_Now_P
                     yp_n = Y_Now_P
@@ -492,7 +481,7 @@ Partial Public Class Form1
                 ' max2(defined_no) is the length of the fixed record, and the replay ends when it
                 ' is reached.
                 If end_status = False And Number = max2(defined_no) Then
-                    Dim ua = MsgBox("終了です")
+                    MsgBox("終了です")
                     end_exe2()
                 End If
 
@@ -515,14 +504,14 @@ Partial Public Class Form1
                         exe_c()
 
                         If end_status = False And Number = Max Then
-                            Dim ua = MsgBox("終了です")
+                            MsgBox("終了です")
                             end_exe()
                         End If
                     Else
                         exe_c2()
 
                         If end_status = False And Number = max2(defined_no) Then
-                            Dim ua = MsgBox("終了です")
+                            MsgBox("終了です")
                             end_exe2()
                         End If
 
@@ -562,8 +551,6 @@ PP:
         Application.DoEvents()
         Threading.Thread.Sleep(500)
 
-        Dim cell As Cell = Grid.Cells(Cell_x(Number), cell_y(Number))
-
         If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then
             xp_n = Cell_x(Number)
             yp_n = cell_y(Number)
@@ -599,12 +586,6 @@ PP:
                 Dim grp_no As Integer = Int(group_no * Rnd() + 1)
                 selected_group = grp_no
 
-                Dim m As String
-                m = ""
-                For i = 1 To group_no - 1
-                    m = m & group_data(i) & ","
-                Next i
-
                 defined_item_max = group_item_max(grp_no)
                 For j = 1 To defined_item_max
                     defined_item_no(j) = group_item_no(j, grp_no)
@@ -621,8 +602,6 @@ PP:
 
         XPoint_Get(defined_item_data)
         YPoint_Get(defined_item_data)
-
-        Dim cell As Cell = Grid.Cells(X_Now_P, Y_Now_P)
 
         If Grid.Put(Turn, X_Now_P, Y_Now_P, upside) Then
             xp_n = X_Now_P
@@ -708,8 +687,6 @@ PP:
     ''' </summary>
     Public Sub CellFromPoint(ByVal X As Integer, ByVal Y As Integer, ByVal pp As Boolean)
 
-        Dim t As Integer
-
         If pp = True Then
             For i = 0 To 7
                 If X > i * 48 + 15 And X <= (i + 1) * 48 + 15 Then
@@ -724,14 +701,12 @@ PP:
         Else
             For i = 0 To 7
                 If X > i * 48 + 15 And X <= (i + 1) * 48 + 15 Then
-                    t = 7 - i
-                    X_Now = t
+                    X_Now = 7 - i
                 End If
             Next i
             For i = 0 To 7
                 If Y > i * 48 + 15 And Y <= (i + 1) * 48 + 15 Then
-                    t = 7 - i
-                    Y_Now = t
+                    Y_Now = 7 - i
                 End If
             Next i
         End If

@@ -195,7 +195,6 @@ Partial Public Class Form1
     Sub control_make()
         button_name()
         ' ++TabControlを動的生成 ++
-        Dim myTabs As New List(Of TabPage)                  ' ページ用のオブジェクト
         Dim myTabcontrol As New TabControl                  ' TabControlコントロール用のオブジェクト
         With myTabcontrol                                   ' TabControlコントロールの設定
             .Name = "TabControl1"                           ' 名前
@@ -217,7 +216,6 @@ Partial Public Class Form1
             myTabPage.UseVisualStyleBackColor = True
             myTabPage.Text = tab_name2(i + 1)                    ' タブタイトル
             myTabPage.Name = "tabpage" & (i + 1)
-            myTabs.Add(myTabPage)                           ' List(Of TabPage)に追加
 
             ' The lookup by name works only because the Name was set to "TabControl1" above.
             Me.Controls("TabControl1").Controls.Add(myTabPage)     ' TabControlコントロールに追加

@@ -2,9 +2,6 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub Start_3()
-        Dim tmp As Cell
-        Dim tmp2 As Cell
-        Dim tmp3 As Cell
         Dim b1, b2, a3 As Integer
         Dim Number_beg, kifu_beg As Integer
 
@@ -40,7 +37,6 @@ Partial Public Class Form1
                     ' higher setting is slower.
                     Threading.Thread.Sleep(2000 - TrackBar1.Value)
                 End If
-                tmp = Grid.Cells(Cell_x(Number), cell_y(Number))
                 ' A rejected Put leaves Turn and the last-move marker unchanged, and the loop
                 ' still moves on to the next move.
                 If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then
@@ -78,7 +74,6 @@ Partial Public Class Form1
                     Application.DoEvents()
                     Threading.Thread.Sleep(TrackBar1.Value)
                 End If
-                tmp2 = Grid.Cells(Cell_x(Number), cell_y(Number))
                 If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then
                     xp_n = Cell_x(Number)
                     yp_n = cell_y(Number)
@@ -122,7 +117,6 @@ Partial Public Class Form1
                     Application.DoEvents()
                     Threading.Thread.Sleep(TrackBar1.Value)
                 End If
-                tmp3 = Grid.Cells(Cell_x(Number), cell_y(Number))
                 If Grid.Put(Turn, Cell_x(Number), cell_y(Number), upside) Then
                     xp_n = Cell_x(Number)
                     yp_n = cell_y(Number)
@@ -403,9 +397,8 @@ Partial Public Class Form1
 
     Public Sub send_data()
         Dim str2 As String
-        Dim q1, q2, q3 As Integer
-        Dim le, col As Integer
-        Dim fc2 As Form
+        Dim q1, q2 As Integer
+        Dim le As Integer
         Dim x1, x2 As Integer
 
         ' The moves to record must be in txt_kifu. Without them nothing is saved.
@@ -441,8 +434,6 @@ Partial Public Class Form1
                 End If
 
                 move_c = Val(lbl_nm.Text) - Max
-                q3 = 0
-                col = move_c
                 If input_mode = 2 Then
                     x1 = selected_x
                     x2 = selected_y + 1
@@ -576,7 +567,6 @@ Partial Public Class Form1
 
             Call input_data()
             Grid.Initialize()
-            fc2 = Form.ActiveForm
             Call display_c()
             Exit Sub
         End If

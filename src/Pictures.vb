@@ -437,9 +437,7 @@ Public Class Pictures
         img.Dispose()
         gc.Dispose()
         Dim HOKAURU As Integer
-        Dim str As String
         HOKAURU = 0
-        str = str_ans
 
 
         Dim i4 As Integer
@@ -447,7 +445,7 @@ Public Class Pictures
         ' Counts "-" among the 64 cell characters, the same count as idou; more than 10 prompts a
         ' check of the Color box.
         For i4 = 1 To 64
-            If Mid(str, i4, 1) = "-" Then
+            If Mid(str_ans, i4, 1) = "-" Then
                 HOKAURU = HOKAURU + 1
             End If
         Next i4
