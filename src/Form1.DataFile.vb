@@ -349,19 +349,18 @@ Partial Public Class Form1
                         rec(i, j) = rec2(i, j - 1)
                         trap_num(i, j) = trap_num2(i, j - 1)
                     ElseIf i >= insert1 + 1 And i <= brock_end1 And j = 1 Then
-                        ' Column 26 is taken as the last shifting column of the previous row. The
-                        ' slot there moves to column 1 of this row. This agrees with colum_data -
-                        ' 1 only when colum_data is 27.
-                        kifu_count(i, j) = kifu_count2(i - 1, 26)
-                        mistake_num(i, j) = mistake_num2(i - 1, 26)
-                        memo(i, j) = memo2(i - 1, 26)
-                        initial_c(i, j) = initial_c2(i - 1, 26)
-                        player_c(i, j) = player_c2(i - 1, 26)
-                        halfway_pic_data(i, j) = halfway_pic_data2(i - 1, 26)
-                        kifu_data(i, j) = kifu_data2(i - 1, 26)
-                        ck(i, j) = ck2(i - 1, 26)
-                        rec(i, j) = rec2(i - 1, 26)
-                        trap_num(i, j) = trap_num2(i - 1, 26)
+                        ' The last shifting column of the previous row moves to column 1 of this
+                        ' row.
+                        kifu_count(i, j) = kifu_count2(i - 1, colum_data - 1)
+                        mistake_num(i, j) = mistake_num2(i - 1, colum_data - 1)
+                        memo(i, j) = memo2(i - 1, colum_data - 1)
+                        initial_c(i, j) = initial_c2(i - 1, colum_data - 1)
+                        player_c(i, j) = player_c2(i - 1, colum_data - 1)
+                        halfway_pic_data(i, j) = halfway_pic_data2(i - 1, colum_data - 1)
+                        kifu_data(i, j) = kifu_data2(i - 1, colum_data - 1)
+                        ck(i, j) = ck2(i - 1, colum_data - 1)
+                        rec(i, j) = rec2(i - 1, colum_data - 1)
+                        trap_num(i, j) = trap_num2(i - 1, colum_data - 1)
                     ElseIf i >= insert1 + 1 And i <= brock_end1 And j > 1 And j <= colum_data - 1 And (i < brock_end1 Or j <= brock_end2) Then
                         kifu_count(i, j) = kifu_count2(i, j - 1)
                         mistake_num(i, j) = mistake_num2(i, j - 1)

@@ -38,9 +38,8 @@ Partial Public Class Form1
         cnt = 0
 
         ' Only positions whose player colour is 2 and which have a stored picture are candidates.
-        ' The loops run over fixed bounds of 40 by 25, so every per-position array must be at
-        ' least that size.
-        For sc = 1 To 40
+        ' The loops run over every group and its rows 1 to 25.
+        For sc = 1 To folda_data_no * folda_no
             For sr = 1 To 25
                 If player_c(sc, sr) = 2 Then
                     If halfway_pic_data(sc, sr) = "" Then
@@ -183,8 +182,8 @@ Partial Public Class Form1
         input_data()
         rd_output_mode.Checked = True
         rd_input_mode.Checked = False
-        ' This clears only folda_data_no * folda_no columns by colum_data rows, not the fixed 40
-        ' by 25 range the other loops walk.
+        ' This clears all colum_data rows of every group, not only the rows 1 to 25 that the
+        ' other loops walk.
         For sc = 1 To folda_data_no * folda_no
             For sr = 1 To colum_data
                 mistake_num(sc, sr) = 0
@@ -273,9 +272,8 @@ Partial Public Class Form1
         input_data()
         rd_input_mode.Checked = False
         rd_output_mode.Checked = True
-        ' This walks every record marked "*" in ck, column by column, using the same 40 by 25
-        ' bounds.
-        For sc = 1 To 40
+        ' This walks every record marked "*" in ck, group by group, over the same rows 1 to 25.
+        For sc = 1 To folda_data_no * folda_no
             For sr = 1 To 25
                 If kifu_data(sc, sr) = "" Then
                 Else

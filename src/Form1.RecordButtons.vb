@@ -161,7 +161,7 @@ Partial Public Class Form1
             ' Index 0 is "Auto"; Comb_1 then lists the group names al_c(1) to al_c(40), and Comb_2
             ' lists rows 1 to 26.
             .Items.Add("Auto")
-            For i = 1 To 40
+            For i = 1 To folda_data_no * folda_no
                 .Items.Add(al_c(i))
             Next
             .DropDownStyle = ComboBoxStyle.DropDownList    ' ドロップダウンスタイルをリストにする
@@ -170,7 +170,7 @@ Partial Public Class Form1
 
         With Comb_2
             .Items.Add("Auto")
-            For i = 1 To 26
+            For i = 1 To colum_data - 1
                 .Items.Add(CStr(i))
             Next
             .DropDownStyle = ComboBoxStyle.DropDownList

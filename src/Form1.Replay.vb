@@ -669,7 +669,7 @@ Partial Public Class Form1
 
         Call input_data()
         max_c = 0
-        For x1 = 1 To 40
+        For x1 = 1 To folda_data_no * folda_no
             For x2 = 1 To 25
                 ' Only slots whose player colour is black and that hold a stored position are
                 ' candidates.
