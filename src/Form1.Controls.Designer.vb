@@ -45,8 +45,8 @@ Partial Public Class Form1
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents SelectNew As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SelectPic As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SelectZMovement As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SelectMovement2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectMovement As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectRecord As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
     Friend WithEvents rd_output_mode As System.Windows.Forms.RadioButton
     Friend WithEvents rd_input_mode As System.Windows.Forms.RadioButton

@@ -9,17 +9,17 @@ Partial Public Class Form1
     Sub input_data()
         Dim flag As Boolean
         Dim RStr() As String
-        Dim White_line As String
+        Dim pic_field As String
         flag = False
-        Dim file_exe As String
-        file_exe = Application.StartupPath & "\reversi_data.csv"
+        Dim file_path As String
+        file_path = Application.StartupPath & "\reversi_data.csv"
         white_sum = 0
         black_sum = 0
         Dim Rline As String
         Dim i As Integer
         Dim j As Integer
 
-        Dim reader As New IO.StreamReader(file_exe, _
+        Dim reader As New IO.StreamReader(file_path, _
              System.Text.Encoding.GetEncoding("Shift-JIS"))
         ' The layout read here matches what output_data writes: a header, folda_no tab names, a
         ' header, one label line per row, the settings line, a header, then colum_data lines per
@@ -57,9 +57,9 @@ Partial Public Class Form1
         Abst_c = Val(RStr(7))
         ' When the settings line has no AutoReverse value, it defaults to 1.
         If RStr.Length > 9 Then
-            upside2 = Val(RStr(9))
+            auto_reverse = Val(RStr(9))
         Else
-            upside2 = 1
+            auto_reverse = 1
         End If
         reader.ReadLine()
         Dim m As Integer = 0
@@ -92,26 +92,26 @@ Partial Public Class Form1
                 If RStr(5) <> "" Then
                     ' A leading apostrophe is dropped so that the board starts at character 1.
                     If Mid(RStr(5), 1, 1) = "'" Then
-                        White_line = Mid(RStr(5), 2)
+                        pic_field = Mid(RStr(5), 2)
                     Else
-                        White_line = RStr(5)
+                        pic_field = RStr(5)
                     End If
                     ' Characters 65 and 66 after the board hold the side to move and the player's
                     ' color. "*" gives 1 and "O" gives 2. Any other character leaves the old
                     ' value.
-                    If Mid(White_line, 65, 1) = "*" Then
+                    If Mid(pic_field, 65, 1) = "*" Then
                         initial_c(i, j) = 1
-                    ElseIf Mid(White_line, 65, 1) = "O" Then
+                    ElseIf Mid(pic_field, 65, 1) = "O" Then
                         initial_c(i, j) = 2
                     End If
-                    If Mid(White_line, 66, 1) = "*" Then
+                    If Mid(pic_field, 66, 1) = "*" Then
                         black_sum = black_sum + 1
                         player_c(i, j) = 1
-                    ElseIf Mid(White_line, 66, 1) = "O" Then
+                    ElseIf Mid(pic_field, 66, 1) = "O" Then
                         white_sum = white_sum + 1
                         player_c(i, j) = 2
                     End If
-                    halfway_pic_data(i, j) = Mid(White_line, 1, 64)
+                    halfway_pic_data(i, j) = Mid(pic_field, 1, 64)
                     kifu_data_n(i, j) = n_count(halfway_pic_data(i, j))
                 End If
                 ' Every data row is indexed up to field 7, so it needs at least eight fields.
@@ -149,12 +149,12 @@ Partial Public Class Form1
         Dim sEncode As System.Text.Encoding = _
             System.Text.Encoding.GetEncoding("Shift-JIS")
         till = Val(Comb_till.Text)
-        Dim file_exe As String
-        file_exe = Application.StartupPath & "\reversi_data.csv"
+        Dim file_path As String
+        file_path = Application.StartupPath & "\reversi_data.csv"
         Call button_name()
         Dim i, j As Integer
         Dim writer As IO.StreamWriter
-        writer = New IO.StreamWriter(file_exe, False, sEncode)
+        writer = New IO.StreamWriter(file_path, False, sEncode)
         writer.Write("Name")
         writer.WriteLine()
         For i = 1 To folda_no
@@ -193,11 +193,11 @@ Partial Public Class Form1
         writer.Write(",")
         ' The saved value comes from the checkbox, not from the value loaded from the file.
         If ck_auto_reverse.Checked Then
-            upside2 = 1
+            auto_reverse = 1
         Else
-            upside2 = 0
+            auto_reverse = 0
         End If
-        writer.Write(upside2)
+        writer.Write(auto_reverse)
         writer.WriteLine()
         writer.Write("No")
         writer.Write(",")
@@ -515,7 +515,7 @@ Partial Public Class Form1
         rd_output_mode.Checked = False
         rd_b.Checked = True
         ck_mode.Checked = True
-        Grid.Initialize_4()
+        Grid.Clear()
         PictureBox1.Invalidate()
         txt_pic.Clear()
         txt_kifu.Clear()
@@ -539,7 +539,7 @@ Partial Public Class Form1
         txt_pic.SelectAll()
     End Sub
 
-    Private Sub SelectZMovement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectZMovement.Click
+    Private Sub SelectMovement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectMovement.Click
         txt_kifu.Focus()
         txt_kifu.SelectAll()
     End Sub
@@ -559,7 +559,7 @@ Partial Public Class Form1
         rd_output_mode.Checked = False
         rd_b.Checked = True
         ck_mode.Checked = True
-        Grid.Initialize_4()
+        Grid.Clear()
         PictureBox1.Invalidate()
         txt_pic.Clear()
         txt_kifu.Clear()
@@ -571,15 +571,15 @@ Partial Public Class Form1
         rd_white.Checked = False
         rd_c_black.Checked = False
         rd_c_white.Checked = False
-        Dim file_exe As String
+        Dim file_path As String
         Dim r_Line(8) As String
         Dim r_pic(8, 8) As Integer
-        file_exe = Application.StartupPath & "\wz.txt"
+        file_path = Application.StartupPath & "\wz.txt"
         Dim i As Integer
         Dim j As Integer
         Dim kifu_line As String
         Dim InputB As String
-        Dim reader As New IO.StreamReader(file_exe, _
+        Dim reader As New IO.StreamReader(file_path, _
         System.Text.Encoding.GetEncoding("Shift-JIS"))
         reader.ReadLine()
         For i = 1 To 4
@@ -645,7 +645,7 @@ Partial Public Class Form1
         End If
         txt_pic.Text = InputB
         cell_status = txt_pic.Text
-        Grid.Initialize_3(cell_status)
+        Grid.Initialize(cell_status)
         PictureBox1.Invalidate()
         number_show()
         txt_kifu.Text = kifu_line

@@ -47,8 +47,8 @@ Partial Class Form1
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.SelectNew = New System.Windows.Forms.ToolStripMenuItem()
         Me.SelectPic = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SelectZMovement = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SelectMovement2ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SelectMovement = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SelectRecord = New System.Windows.Forms.ToolStripMenuItem()
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()
         Me.rd_output_mode = New System.Windows.Forms.RadioButton()
         Me.rd_input_mode = New System.Windows.Forms.RadioButton()
@@ -444,7 +444,7 @@ Partial Class Form1
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelectNew, Me.SelectPic, Me.SelectZMovement, Me.SelectMovement2ToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SelectNew, Me.SelectPic, Me.SelectMovement, Me.SelectRecord})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(1350, 24)
@@ -463,17 +463,17 @@ Partial Class Form1
         Me.SelectPic.Size = New System.Drawing.Size(72, 20)
         Me.SelectPic.Text = "Select Pic."
         '
-        'SelectZMovement
+        'SelectMovement
         '
-        Me.SelectZMovement.Name = "SelectZMovement"
-        Me.SelectZMovement.Size = New System.Drawing.Size(110, 20)
-        Me.SelectZMovement.Text = "Select Movement"
+        Me.SelectMovement.Name = "SelectMovement"
+        Me.SelectMovement.Size = New System.Drawing.Size(110, 20)
+        Me.SelectMovement.Text = "Select Movement"
         '
-        'SelectMovement2ToolStripMenuItem
+        'SelectRecord
         '
-        Me.SelectMovement2ToolStripMenuItem.Name = "SelectMovement2ToolStripMenuItem"
-        Me.SelectMovement2ToolStripMenuItem.Size = New System.Drawing.Size(90, 20)
-        Me.SelectMovement2ToolStripMenuItem.Text = "Select Record"
+        Me.SelectRecord.Name = "SelectRecord"
+        Me.SelectRecord.Size = New System.Drawing.Size(90, 20)
+        Me.SelectRecord.Text = "Select Record"
         '
         'GroupBox4
         '

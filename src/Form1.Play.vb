@@ -169,7 +169,7 @@ Partial Public Class Form1
             num_count += 1
         Else
             ' If the side now to move has no legal move, the turn goes back to the other side and
-            ' path is set. This lets the click handler's auto-play loop see the pass.
+            ' passed is set. This lets the click handler's auto-play loop see the pass.
             If Turn = CellStatus.Black Then
                 Turn = CellStatus.White
                 CellStatus_now = CellStatus.White
@@ -186,7 +186,7 @@ Partial Public Class Form1
                 Else
                     Turn = CellStatus.Black
                 End If
-                path = True
+                passed = True
 
             End If
 
@@ -491,9 +491,9 @@ Partial Public Class Form1
             ' already handed the turn back to the player, nothing is auto-played.
             If end_status <> True Then '相手と手番が当番になるまでループ
 
-                If path = True Then
+                If passed = True Then
                     If Turn = PlayerColor Then
-                        path = False
+                        passed = False
                         GoTo PP
                     End If
                 End If
@@ -518,11 +518,11 @@ Partial Public Class Form1
                     End If
 
                     ' Without a pass, one opponent move returns the turn to the player. After a
-                    ' pass that leaves the opponent to move, path is cleared and another move is
+                    ' pass that leaves the opponent to move, passed is cleared and another move is
                     ' played.
-                    If path = False Then Exit Do
+                    If passed = False Then Exit Do
                     If Turn <> PlayerColor Then
-                        path = False
+                        passed = False
                     Else
                         Exit Do
                     End If
@@ -734,7 +734,7 @@ PP:
     Public Sub mode_out()
 
         ck_mode.Checked = True
-        Grid.Initialize_4()
+        Grid.Clear()
         PictureBox1.Invalidate()
 
         txt_pic.Clear()
@@ -826,7 +826,7 @@ PP:
         multiple_try = False
         Turn = CellStatus.Black
         Number = 0
-        path = False
+        passed = False
         end_status = False
         Line_data = ""
 
@@ -836,7 +836,7 @@ PP:
         txt_kifu2.Clear()
         txt_kifu2.Update()
 
-        path = False
+        passed = False
         end_status = False
 
         Max = 0

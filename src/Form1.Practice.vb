@@ -82,7 +82,7 @@ Partial Public Class Form1
             PictureBox1.Invalidate()
         Else
 
-            Grid.Initialize_2(pic_data, upside)
+            Grid.Initialize(pic_data, upside)
             PictureBox1.Invalidate()
 
             Line_data = kifu_data(selected_x, selected_y)
@@ -150,12 +150,12 @@ Partial Public Class Form1
                 End If
             End If
             ' With ck_show unchecked, Start runs on the position as it is. With it checked, the
-            ' picture is reloaded through Initialize_3 and the disc counts are refreshed before
+            ' picture is reloaded through Initialize and the disc counts are refreshed before
             ' Start_3.
             If ck_show.Checked = False Then
                 Start()
             Else
-                Grid.Initialize_3(pic_data)
+                Grid.Initialize(pic_data)
                 PictureBox1.Invalidate()
                 number_show()
                 Start_3()
@@ -213,7 +213,7 @@ Partial Public Class Form1
         If rd_input_mode.Checked = True Then
             ' The first 64 characters hold the board, one per square.
             cell_status = Mid(cell_status_out, 1, 64)
-            Grid.Initialize_3(cell_status)
+            Grid.Initialize(cell_status)
             kifu_status = ""
             If txt_pic.Text = "" Then
                 If output_s() = False Then
@@ -341,13 +341,13 @@ Partial Public Class Form1
                             End If
                             lbl_c.Update()
                             PlayerColor = player_c(selected_x, selected_y)
-                            Grid.Initialize_3(pic_data)
+                            Grid.Initialize(pic_data)
                             PictureBox1.Invalidate()
                             number_show()
                             Start_3()
-                            ' When Start_3 leaves rc at 7, the whole walk stops. end_code carries
+                            ' When Start_3 leaves rc at No, the whole walk stops. end_code carries
                             ' that stop out of the outer loop.
-                            If rc = 7 Then
+                            If rc = MsgBoxResult.No Then
                                 end_code = True
                                 Exit For
                             End If

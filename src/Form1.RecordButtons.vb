@@ -53,7 +53,7 @@ Partial Public Class Form1
             Comb_till.Items.Add(CStr(till_i))
         Next
         Comb_till.Text = till
-        If upside2 = 1 Then
+        If auto_reverse = 1 Then
             ck_auto_reverse.Checked = True
         Else
             ck_auto_reverse.Checked = False
@@ -68,33 +68,33 @@ Partial Public Class Form1
         For i = 1 To folda_data_no * folda_no
             For j1 = 1 To colum_data
                 If j1 < colum_data Then
-                    Dim tst3 As String
+                    Dim btn_name As String
                     ' Names are prefix plus row without the space Str adds, e.g. "c" & "5" = "c5",
                     ' matching the names built in control_make.
-                    tst3 = al_c(i) & Mid(Str(j1), 2)
+                    btn_name = al_c(i) & Mid(Str(j1), 2)
                     For Each con2 As Control In dic.Values
                         If TypeOf con2 Is Button Then
-                            If con2.Name = tst3 Then
-                                AddHandler con2.Click, AddressOf Button_Click
+                            If con2.Name = btn_name Then
+                                AddHandler con2.Click, AddressOf RecordButton_Click
                             End If
                         End If
                     Next
-                    Dim tst2 As String
-                    tst2 = "ckb" & al_c(i) & Mid(Str(j1), 2)
+                    Dim ckb_name As String
+                    ckb_name = "ckb" & al_c(i) & Mid(Str(j1), 2)
                     For Each con2 As Control In dic.Values
                         If TypeOf con2 Is CheckBox Then
-                            If con2.Name = tst2 Then
-                                AddHandler con2.Click, AddressOf CheckBoxa_CheckedChanged
+                            If con2.Name = ckb_name Then
+                                AddHandler con2.Click, AddressOf RecordCheckBox_Click
                             End If
                         End If
                     Next
                 Else
-                    Dim tst4 As String
-                    tst4 = al_c(i) & "_sum"
+                    Dim sum_name As String
+                    sum_name = al_c(i) & "_sum"
                     For Each con2 As Control In dic.Values
                         If TypeOf con2 Is Button Then
-                            If con2.Name = tst4 Then
-                                AddHandler con2.Click, AddressOf Button_Click2
+                            If con2.Name = sum_name Then
+                                AddHandler con2.Click, AddressOf SumButton_Click
                             End If
                         End If
                     Next
@@ -339,7 +339,7 @@ Partial Public Class Form1
         Next
         Return s
     End Function
-    Private Sub Button_Click(sender As Object, e As EventArgs)
+    Private Sub RecordButton_Click(sender As Object, e As EventArgs)
         PictureBox1.Enabled = True
         ck_auto_reverse.Update()
         Call button_name()
@@ -471,7 +471,7 @@ Partial Public Class Form1
 
                 If ck_show.Checked = False Then
 
-                    Grid.Initialize_3(pic_data)
+                    Grid.Initialize(pic_data)
                     PictureBox1.Invalidate()
                     Line_data = rec(selected_x, selected_y)   '棋譜データに戻す
                     Number = kifu_data_n(b, num)
@@ -486,7 +486,7 @@ Partial Public Class Form1
                     selected_y = num
                     pic_data = halfway_pic_data(selected_x, selected_y)
 
-                    Grid.Initialize_2(pic_data, upside)
+                    Grid.Initialize(pic_data, upside)
                     PictureBox1.Invalidate()
                     Line_data = rec(selected_x, selected_y)   '棋譜データに戻す
                     If Mid(Line_data, 1, 2) = "f5" Then
@@ -522,7 +522,7 @@ Partial Public Class Form1
                     lbl_c.Update()
                     PlayerColor = player_c(selected_x, selected_y)
 
-                    Grid.Initialize_3(pic_data)
+                    Grid.Initialize(pic_data)
                     PictureBox1.Invalidate()
                     Call number_show()
 
@@ -592,7 +592,7 @@ Partial Public Class Form1
             End If
         Next hairetu3
     End Sub
-    Private Sub CheckBoxa_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RecordCheckBox_Click(sender As Object, e As EventArgs)
         Dim b As Integer
         Dim al As String
         Dim al2 As String
@@ -628,7 +628,7 @@ Partial Public Class Form1
         Call display_c()
 
     End Sub
-    Private Sub Button_Click2(sender As Object, e As EventArgs)
+    Private Sub SumButton_Click(sender As Object, e As EventArgs)
         '棋譜をランダムに決める
         Dim b As Integer
         Dim c As Integer
@@ -707,7 +707,7 @@ Partial Public Class Form1
                     lbl_c.Text = "White"
                 End If
             End If
-            Grid.Initialize_2(pic_data, upside)
+            Grid.Initialize(pic_data, upside)
             PictureBox1.Invalidate()
             Line_data = rec(b, c)   '棋譜データに戻す
             If Mid(Line_data, 1, 2) = "f5" Then
@@ -745,7 +745,7 @@ Partial Public Class Form1
                 Start()
 
             Else
-                Grid.Initialize_3(pic_data)
+                Grid.Initialize(pic_data)
                 PictureBox1.Invalidate()
                 Call number_show()
                 Start_3()

@@ -184,7 +184,7 @@ Partial Public Class Form1
 
         rd_b.Checked = True
         ck_mode.Checked = True
-        Grid.Initialize_4()
+        Grid.Clear()
         PictureBox1.Invalidate()
         txt_pic.Clear()
         txt_kifu.Clear()
@@ -345,7 +345,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub SelectMovement2ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectMovement2ToolStripMenuItem.Click
+    Private Sub SelectRecord_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectRecord.Click
         txt_kifu2.Focus()
         txt_kifu2.SelectAll()
     End Sub
@@ -359,7 +359,7 @@ Partial Public Class Form1
             txt_kifu.Clear()
         End If
         Call output_s()
-        Grid.Initialize_3(cell_status)
+        Grid.Initialize(cell_status)
         PictureBox1.Invalidate()
 
         Call number_show()
@@ -702,7 +702,7 @@ Partial Public Class Form1
             Grid.Initialize()
             PictureBox1.Invalidate()
         Else
-            Grid.Initialize_2(pic_data, upside)
+            Grid.Initialize(pic_data, upside)
             PictureBox1.Invalidate()
             Line_data = rec(selected_x, selected_y)
 
@@ -766,7 +766,7 @@ Partial Public Class Form1
                 Call Start()
             Else
 
-                Grid.Initialize_3(pic_data)
+                Grid.Initialize(pic_data)
                 PictureBox1.Invalidate()
                 Call number_show()
                 Call Start_3()

@@ -59,7 +59,7 @@ Partial Public Class Form1
     Private X_Now_P As Integer
     Private Y_Now_P As Integer
     Private Player As Integer
-    Private path As Boolean = False
+    Private passed As Boolean = False
     Private end_status As Boolean = False
     Private double_exe As Boolean = False
     Private group_number As Integer = 1
@@ -178,7 +178,7 @@ Partial Public Class Form1
     Private input_mode As Integer = 0
     Dim rc As Long = 0
     Dim upside As Boolean = True
-    Dim upside2 As Integer = 0
+    Dim auto_reverse As Integer = 0
     Dim till As Integer = 45
 
     ''' <summary>

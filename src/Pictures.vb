@@ -11,8 +11,8 @@ Public Class Pictures
 
     ' マウスの開始位置と終了位置
     Private sPos, ePos As MouseEventArgs
-    Private xxx As Integer
-    Private yyy As Integer
+    Private sel_width As Integer
+    Private sel_height As Integer
     Private ans(8, 8) As Integer
     Dim str_ans As String = ""
     Dim code_path As String
@@ -36,7 +36,7 @@ Public Class Pictures
     End Class
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Pictures_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PictureBox1.Refresh()
         PictureBox2.Refresh()
         PictureBox1.ClientSize = New Size(70000, 6000)
@@ -174,16 +174,16 @@ Public Class Pictures
             .SizeMode = PictureBoxSizeMode.AutoSize
 
             gc = Graphics.FromImage(.Image)
-            xxx = (ePos.X - sPos.X)
-            yyy = (ePos.Y - sPos.Y)
+            sel_width = (ePos.X - sPos.X)
+            sel_height = (ePos.Y - sPos.Y)
 
             Dim dx As Integer
             Dim dy As Integer
             Dim Dd As Integer
             ' Cell size is an eighth of the selection, and colour mode uses the smaller side so
             ' cells are square. Example: 400×320 gives dx 50, dy 40, Dd 40, D2 20.
-            dx = Int(xxx / 8)
-            dy = Int(yyy / 8)
+            dx = Int(sel_width / 8)
+            dy = Int(sel_height / 8)
 
             If dx >= dy Then
                 Dd = dy
@@ -205,9 +205,9 @@ Public Class Pictures
 
             If ck_color.Checked Then
 
-                Dim aa As Integer
-                Dim a As Integer
-                Dim b As Integer
+                Dim red As Integer
+                Dim blue As Integer
+                Dim green As Integer
                 Dim x As Integer
                 Dim y As Integer
                 Dim cc As Color
@@ -224,10 +224,10 @@ Public Class Pictures
                         x = sPos.X + (Dd * (ll - 1)) + D2
                         y = sPos.Y + (Dd * (kk - 1)) + D2
                         cc = img.GetPixel(x, y)
-                        b = cc.G
-                        a = cc.B
-                        aa = cc.R
-                        point(n) = b + a + aa
+                        green = cc.G
+                        blue = cc.B
+                        red = cc.R
+                        point(n) = green + blue + red
                         aans(ll, kk) = point(n)
                         ll = ll + 1
                     Loop Until ll > 8
@@ -262,9 +262,9 @@ Public Class Pictures
                         y3 = y1 + Int(y2)
 
                         Dim ii2 As Single
-                        Dim aa As Integer
-                        Dim a As Integer
-                        Dim b As Integer
+                        Dim red As Integer
+                        Dim blue As Integer
+                        Dim green As Integer
                         Dim x As Integer
                         Dim y As Integer
                         Dim cc As Color
@@ -275,10 +275,10 @@ Public Class Pictures
                                 y = y3 + yy2 - (1)
 
                                 cc = img.GetPixel(x, y)
-                                b = cc.G
-                                a = cc.B
-                                aa = cc.R
-                                point(n) = point(n) + (b + a + aa)
+                                green = cc.G
+                                blue = cc.B
+                                red = cc.R
+                                point(n) = point(n) + (green + blue + red)
                                 aans(ll, kk) = point(n)
 
                             Next yy2
@@ -376,20 +376,20 @@ Public Class Pictures
             Do
                 i1 = 1
                 Do
-                    Dim black As Integer
-                    Dim white As Integer
-                    Dim yoko As Integer
+                    Dim to_mid As Integer
+                    Dim to_max As Integer
+                    Dim to_min As Integer
 
                     ' Each cell goes to the nearest of min, i3 and Max, with ties falling to the
                     ' later branch. The min level is always "*"; with Color checked Max gives "O"
                     ' and i3 gives "-", unchecked they swap.
-                    black = System.Math.Abs(i3 - aans(i1, i2))
-                    white = System.Math.Abs(aans(i1, i2) - Max)
-                    yoko = System.Math.Abs(aans(i1, i2) - min)
+                    to_mid = System.Math.Abs(i3 - aans(i1, i2))
+                    to_max = System.Math.Abs(aans(i1, i2) - Max)
+                    to_min = System.Math.Abs(aans(i1, i2) - min)
 
-                    If yoko < black Then
+                    If to_min < to_mid Then
                         str_ans &= "*"
-                    ElseIf white < black Then
+                    ElseIf to_max < to_mid Then
                         If ck_color.Checked Then
                             str_ans &= "O"
                         Else
@@ -436,8 +436,8 @@ Public Class Pictures
         ' リソースを解放する
         img.Dispose()
         gc.Dispose()
-        Dim HOKAURU As Integer
-        HOKAURU = 0
+        Dim blank_count As Integer
+        blank_count = 0
 
 
         Dim i4 As Integer
@@ -446,11 +446,11 @@ Public Class Pictures
         ' check of the Color box.
         For i4 = 1 To 64
             If Mid(str_ans, i4, 1) = "-" Then
-                HOKAURU = HOKAURU + 1
+                blank_count = blank_count + 1
             End If
         Next i4
 
-        If HOKAURU > 10 Then
+        If blank_count > 10 Then
             MsgBox("画像の取り込みが不正確です。" & vbCrLf & "Colorのチェックを確認して")
         End If
 

@@ -20,7 +20,7 @@ Public Class ReverseGrid
     ''' The start position: d4 and e5 White, e4 and d5 Black.
     ''' </summary>
     Public Sub Initialize()
-        Initialize_4()
+        Clear()
         Cells(3, 3).Status = CellStatus.White
         Cells(4, 4).Status = CellStatus.White
         Cells(4, 3).Status = CellStatus.Black
@@ -28,17 +28,17 @@ Public Class ReverseGrid
     End Sub
 
     ''' <summary>
-    ''' A stored position is never turned: the same as Initialize_3(pic).
+    ''' A stored position is never turned: the same as Initialize(pic).
     ''' </summary>
-    Public Sub Initialize_2(ByVal pic As String, ByVal upside As Boolean)
-        Initialize_3(pic)
+    Public Sub Initialize(ByVal pic As String, ByVal upside As Boolean)
+        Initialize(pic)
     End Sub
 
     ''' <summary>
     ''' The position from the first 64 characters, rows 1 to 8, each from a to h (character
     ''' y*8+x+1): "*" Black, "O" White, anything else empty.
     ''' </summary>
-    Public Sub Initialize_3(ByVal pic As String)
+    Public Sub Initialize(ByVal pic As String)
         For y = 0 To 7
             For x = 0 To 7
                 Select Case Mid(pic, y * 8 + x + 1, 1)
@@ -56,7 +56,7 @@ Public Class ReverseGrid
     ''' <summary>
     ''' Every cell empty.
     ''' </summary>
-    Public Sub Initialize_4()
+    Public Sub Clear()
         For Each c As Cell In Cells
             c.Status = CellStatus.Nothing
         Next

@@ -23,7 +23,7 @@ Public Class BoardTests
     <Fact>
     Public Sub PutFlipsEveryClosedLineAndRefusesTheRest()
         Dim g As New ReverseGrid(True)
-        g.Initialize_3("--------" &
+        g.Initialize("--------" &
                        "--------" &
                        "--*-----" &
                        "---O----" &
@@ -54,7 +54,7 @@ Public Class BoardTests
     Public Sub PositionsAndPointsFollowTheSquares()
         Dim g As New ReverseGrid(True)
         ' Character y*8+x+1: the 6th is f1, the 57th a8.
-        g.Initialize_3("-----*" & New String("-"c, 50) & "O*")
+        g.Initialize("-----*" & New String("-"c, 50) & "O*")
         Assert.Equal(CellStatus.Black, g.Cells(5, 0).Status)
         Assert.Equal(CellStatus.White, g.Cells(0, 7).Status)
         Assert.Equal(CellStatus.Black, g.Cells(1, 7).Status)

@@ -219,7 +219,7 @@ Public Class MakingTests
     Public Sub MenusSelectTheirText()
         Run(Sub()
                 Dim f = Open()
-                For Each pair In {Tuple.Create(f.SelectPic, f.txt_pic), Tuple.Create(f.SelectZMovement, f.txt_kifu), Tuple.Create(f.SelectMovement2ToolStripMenuItem, f.txt_kifu2)}
+                For Each pair In {Tuple.Create(f.SelectPic, f.txt_pic), Tuple.Create(f.SelectMovement, f.txt_kifu), Tuple.Create(f.SelectRecord, f.txt_kifu2)}
                     pair.Item2.Text = "f5d6"
                     pair.Item2.SelectionLength = 0
                     pair.Item1.PerformClick()
