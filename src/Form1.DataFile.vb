@@ -43,14 +43,14 @@ Partial Public Class Form1
         ' The settings line needs at least eight fields. A Till value of zero or a non-numeric one
         ' falls back to 45, as does a missing Till label.
         If RStr(4) = "Till" Then
-            till = CStr(Val(RStr(5)))
+            till = Val(RStr(5))
             If Val(RStr(5)) = 0 Then
-                Comb_till.Text = CStr(45)
+                Comb_till.Text = "45"
                 till = 45
             End If
             Comb_till.Text = till
         Else
-            Comb_till.Text = CStr(45)
+            Comb_till.Text = "45"
             till = 45
         End If
         Comb_till.Update()
